@@ -32,15 +32,13 @@ Namespace Db
             Dim Connstr As New StringBuilder
 
             ' Values are inserted as they are, without quoting, so none of them may contain a
-            ' semicolon. Encoding=UNICODE carries the Japanese names and text to the server
-            ' intact.
+            ' semicolon.
             With Connstr
                 .AppendFormat("Server={0};", aInitParam.Postgres.IpAddress)
                 .AppendFormat("Port={0};", aInitParam.Postgres.Port)
                 .AppendFormat("User Id={0};", aInitParam.Postgres.UserName)
                 .AppendFormat("Password={0};", aInitParam.Postgres.Password)
                 .AppendFormat("Database={0};", aInitParam.Postgres.DbName)
-                .AppendFormat("Encoding=UNICODE")
             End With
 
             '接続オブジェクトの生成
@@ -1214,7 +1212,7 @@ Namespace Db
                 sql &= "Delete from 顧客マスター"
                 ' Both the id and the customer code must match, so a changed code makes this
                 ' throw.
-                sql &= String.Format(" where ""顧客ID""={0}", 顧客ID)
+                sql &= String.Format(" where ""顧客id""={0}", 顧客ID)
                 sql &= String.Format(" and ""得意先コード""='{0}'", EscapeSqlText(得意先コード))
 
                 Dim da As NpgsqlCommand = New NpgsqlCommand(sql, Me._con)
@@ -1651,7 +1649,7 @@ Namespace Db
             Try
                 Dim sql As String = String.Empty
                 sql &= "Delete from 請求先マスター"
-                sql &= String.Format(" where ""請求先NO""={0}", 請求先NO)
+                sql &= String.Format(" where ""請求先no""={0}", 請求先NO)
 
                 Dim da As NpgsqlCommand = New NpgsqlCommand(sql, Me._con)
                 Dim ret As Integer = da.ExecuteNonQuery

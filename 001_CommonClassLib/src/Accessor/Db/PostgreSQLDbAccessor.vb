@@ -31,7 +31,6 @@ Namespace Accessor.Db
                 .AppendFormat("User Id={0};", aUserId)
                 .AppendFormat("Password={0};", aPassword)
                 .AppendFormat("Database={0};", aDatabaseName)
-                .AppendFormat("Encoding=UNICODE")
             End With
 
             ' Only the connection object is created here; nothing is opened until Connect.
@@ -110,7 +109,7 @@ Namespace Accessor.Db
                         type = Data.DbType.Decimal
                 End Select
                 cmd.Parameters.Add(New NpgsqlParameter(param, type))
-                cmd.Parameters.Item(param).Value = vo.value
+                cmd.Parameters.Item(param).Value = If(vo.value Is Nothing, DBNull.Value, vo.value)
 
             Next
 
@@ -182,7 +181,7 @@ Namespace Accessor.Db
                         type = Data.DbType.Decimal
                 End Select
                 cmd.Parameters.Add(New NpgsqlParameter(param, type))
-                cmd.Parameters.Item(param).Value = vo.value
+                cmd.Parameters.Item(param).Value = If(vo.value Is Nothing, DBNull.Value, vo.value)
 
             Next
 

@@ -94,7 +94,7 @@ Namespace Accessor.Db.Tables.PostgreSQL
         ''' <remarks></remarks>
         Public Function SelectByMaxFY() As Boolean
             ' f/y が一番大きいレコードを取得するSQL文
-            Dim WhereCode_f_y_Max As String = """f/y"" = (SELECT MAX(""f/y"") FROM 集計日マスター)"
+            Dim WhereCode_f_y_Max As String = """F/Y"" = (SELECT MAX(""F/Y"") FROM 集計日マスター)"
 
             '選択
             Return [Select](WhereCode_f_y_Max)

@@ -6,7 +6,7 @@ Namespace Types.Db.Tables.PostgreSQL
 ''' out of any of them is silently skipped in that direction.
 ''' </summary>
 Public Class 業務マスターTableDataSetType
-    Inherits CommonClassLib.Interfaces.DataSet
+    Inherits DataSet
 
     ' =============================================================
     '   エンティティデータ
@@ -410,7 +410,7 @@ End Class
 ''' same FieldType objects; they are created once per process.
 ''' </summary>
 Public Class 業務マスターTableFieldsType
-    Implements CommonClassLib.Interfaces.ITableFields
+    Implements ITableFields
 
     ' *****************************************************
     '   テーブルフィールド情報

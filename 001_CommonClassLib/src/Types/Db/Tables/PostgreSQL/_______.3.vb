@@ -34,7 +34,7 @@ Namespace Types.Db.Tables.PostgreSQL
             Me.最終更新者 = GetValue(valueSet, 手配先マスターTableFieldsType.最終更新者)
         End Sub
 
-        Public Overrides Function ToFieldsValueList() As System.Collections.Generic.List(Of Types.FieldValueType)
+        Public Overrides Function ToFieldsValueList() As System.Collections.Generic.List(Of FieldValueType)
             Dim results As New List(Of FieldValueType)
             With results
                 .Add(New FieldValueType(手配先マスターTableFieldsType.手配先ID, 手配先ID))

@@ -34,7 +34,7 @@ Namespace Types.Db.Tables.PostgreSQL
             Me.最終更新者 = GetValue(valueSet, 材質硬度マスターTableFieldsType.最終更新者)
         End Sub
 
-        Public Overrides Function ToFieldsValueList() As System.Collections.Generic.List(Of Types.FieldValueType)
+        Public Overrides Function ToFieldsValueList() As System.Collections.Generic.List(Of FieldValueType)
             Dim results As New List(Of FieldValueType)
             With results
                 .Add(New FieldValueType(材質硬度マスターTableFieldsType.材質硬度ID, 材質硬度ID))

@@ -70,7 +70,7 @@ Namespace Types.Db.Tables.PostgreSQL
             Me.最終更新者 = GetValue(valueSet, 日報データテーブルTableFieldsType.最終更新者)
         End Sub
 
-        Public Overrides Function ToFieldsValueList() As System.Collections.Generic.List(Of Types.FieldValueType)
+        Public Overrides Function ToFieldsValueList() As System.Collections.Generic.List(Of FieldValueType)
             Dim results As New List(Of FieldValueType)
             With results
                 .Add(New FieldValueType(日報データテーブルTableFieldsType.工数ID, 工数ID))
