@@ -7,15 +7,10 @@ using System.Drawing;
 using System.Drawing.Printing;
 using System.Text.RegularExpressions;
 using System.IO;
-using CommonClassLib.Globals.Accessor;
+using static CommonClassLib.Globals.Accessor;
 using CommonClassLib.Accessor.Db.Tables.PostgreSQL;
 using CommonClassLib.Types.Db.Tables.PostgreSQL;
-using CommonClassLib.Types.Db.Views.PostgreSQL;
-using CommonClassLib.Globals.Controls;
-using CommonClassLib.Globals.Accessor.Service;
-using CommonClassLib.Accessor.Service.Enum;
-using CommonClassLib.Exview;
-using CommonClassLib.Globals.Accessor.Db;
+using static CommonClassLib.Globals.Accessor.Db;
 
 namespace CommonProcessLib
 {

@@ -18,6 +18,12 @@ Public Class CustomTextBox
         ''' <summary>文字数を基準</summary>
         Length = 1
 
+        ''' <summary>半角を1とする基準。Byteと同じ扱い</summary>
+        HALF = 0
+
+        ''' <summary>バイト数を指定。Byteと同じ扱い</summary>
+        バイト数指定 = 0
+
     End Enum
 
     ''' <summary>
@@ -32,10 +38,13 @@ Public Class CustomTextBox
         TrimEnd = 1
 
         ''' <summary>先頭と末尾のスペースを除去</summary>
-        Trim = 2
+        TRIM = 2
 
         ''' <summary>スペース除去を行わない</summary>
         None = 3
+
+        ''' <summary>前後の空白を除去。TRIMと同じ扱い</summary>
+        前後の空白の除去 = 2
 
     End Enum
 #End Region
@@ -260,7 +269,7 @@ Public Class CustomTextBox
             Case TrimSupportKinds.TrimEnd
                 Me.Text = Me.Text.TrimEnd()
 
-            Case TrimSupportKinds.Trim
+            Case TrimSupportKinds.TRIM
                 Me.Text = Me.Text.Trim()
 
             Case TrimSupportKinds.None

@@ -19,5 +19,11 @@ Public Interface IFractionProcessingKind
 
         ''' <summary>四捨五入</summary>
         Round = 1
+
+        ''' <summary>切り捨て。Dropと同じ扱い</summary>
+        FLOOR = 0
+
+        ''' <summary>端数処理無し。Dropと同じ扱い(小数点以下有効桁数までの切り捨て)</summary>
+        無し = 0
     End Enum
 End Interface

@@ -1,9 +1,9 @@
 using System;
 using System.Collections.Generic;
-using CommonClassLib.Globals.Accessor;
+using AccessorGlobal = CommonClassLib.Globals.Accessor;
 using CommonClassLib.Accessor.Db.Tables.PostgreSQL;
 using CommonClassLib.Types.Db.Tables.PostgreSQL;
-using CommonClassLib.Globals.Accessor.Db;
+using static CommonClassLib.Globals.Accessor.Db;
 
 namespace CommonProcessLib.Process
 {

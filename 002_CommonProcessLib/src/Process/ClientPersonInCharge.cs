@@ -150,7 +150,7 @@ namespace CommonProcessLib.Process
     /// 顧客担当者情報取得
     /// </summary>
     /// <returns>CIPDatas</returns>
-    public static CommonProcessLib.Types.ClientPersonInChargeData GetCIPDatas(Int32 担当者ID)
+    public static CommonProcessLib.Types.ClientPersonInChargeData GetCIPDatas(Int32 顧客ID, Int32 担当者ID)
     {
         // Opens the shared global connection, which the finally block closes again.
         CommonClassLib.Globals.Accessor.Db.PostgreSQL.Connect();
@@ -158,8 +158,8 @@ namespace CommonProcessLib.Process
         {
             CommonProcessLib.Types.ClientPersonInChargeData registedData = new CommonProcessLib.Types.ClientPersonInChargeData();
             CommonClassLib.Accessor.Db.Tables.PostgreSQL.顧客担当者マスターTableAccessor Accessor = new CommonClassLib.Accessor.Db.Tables.PostgreSQL.顧客担当者マスターTableAccessor(CommonClassLib.Globals.Accessor.Db.PostgreSQL);
-            // Looks up by person ID alone, without a client ID.
-            if (!Accessor.SelectByKey(担当者ID))
+            // 担当者ID is numbered per customer, so the customer is part of the key.
+            if (!Accessor.SelectByKey(顧客ID, 担当者ID))
             {
                 string msg = String.Format("{0}から担当者ID[{1}]の顧客情報取得に失敗しました。", "顧客担当者マスター", 担当者ID);
                 throw new Exception(msg);

@@ -1,6 +1,6 @@
 using System;
 using System.Collections.Generic;
-using CommonClassLib.Globals;
+using static CommonClassLib.Globals;
 using CommonClassLib.Types;
 using CommonClassLib.Types.Db;
 using CommonClassLib.Types.Db.Tables;

@@ -1,7 +1,7 @@
 using System;
 using System.Collections.Generic;
 using CommonClassLib.Accessor.Db.Tables.PostgreSQL;
-using CommonClassLib.Globals.Accessor.Db;
+using static CommonClassLib.Globals.Accessor.Db;
 using CommonClassLib.Types.Db.Tables.PostgreSQL;
 
 namespace CommonProcessLib.Process

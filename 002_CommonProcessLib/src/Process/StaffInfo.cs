@@ -1,5 +1,5 @@
 using CommonClassLib.Accessor.Db.Tables.PostgreSQL;
-using CommonClassLib.Globals;
+using static CommonClassLib.Globals;
 using CommonClassLib.Types.Db.Tables.PostgreSQL;
 using CommonProcessLib.Types;
 using System;

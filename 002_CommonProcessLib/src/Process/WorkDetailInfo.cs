@@ -3,7 +3,7 @@ using System.Collections.Generic;
 
 using CommonClassLib.Types.Db.Tables.PostgreSQL;
 using CommonClassLib.Accessor.Db.Tables.PostgreSQL;
-using CommonClassLib.Globals.Accessor;
+using static CommonClassLib.Globals.Accessor;
 
 namespace CommonProcessLib.Process
 {

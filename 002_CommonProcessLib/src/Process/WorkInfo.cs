@@ -1,6 +1,6 @@
 using System;
 using System.Collections.Generic;
-using CommonClassLib.Globals.Accessor.Db;
+using static CommonClassLib.Globals.Accessor.Db;
 using CommonClassLib.Types.Db.Tables.PostgreSQL;
 using CommonClassLib.Accessor.Db.Tables.PostgreSQL;
 

@@ -1,5 +1,5 @@
 using System;
-using CommonClassLib.Globals;
+using static CommonClassLib.Globals;
 using CommonClassLib.Types;
 using CommonClassLib.Types.Db;
 using CommonClassLib.Types.Db.Tables;

@@ -2,8 +2,8 @@ using System;
 using System.Linq;
 using CommonClassLib.Types.Db.Tables.PostgreSQL;
 using CommonClassLib.Accessor.Db.Tables.PostgreSQL;
-using CommonClassLib.Globals.Accessor;
-using CommonClassLib.Globals.Accessor.Db;
+using AccessorGlobal = CommonClassLib.Globals.Accessor;
+using static CommonClassLib.Globals.Accessor.Db;
 
 namespace CommonProcessLib.Process {
     /// <summary>

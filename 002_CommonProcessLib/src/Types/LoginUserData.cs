@@ -1,4 +1,4 @@
-using CommonClassLib.Globals;
+using static CommonClassLib.Globals;
 using CommonClassLib.Types;
 using CommonClassLib.Types.Db;
 using CommonClassLib.Types.Db.Tables;

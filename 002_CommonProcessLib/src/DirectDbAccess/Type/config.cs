@@ -1,4 +1,4 @@
-using CommonClassLib.Globals;
+using static CommonClassLib.Globals;
 using CommonClassLib.Types;
 using System;
 using System.Windows.Forms;

@@ -3,7 +3,7 @@ using System.Collections.Generic;
 using System.Text;
 using Npgsql;
 using System.Data;
-using CommonClassLib.Globals.InitParam;
+using static CommonClassLib.Globals;
 
 namespace CommonProcessLib.DirectDbAccess.process
 {
@@ -70,17 +70,18 @@ namespace CommonProcessLib.DirectDbAccess.process
             NpgsqlDataReader reader = command.ExecuteReader();
 
             while (reader.Read());
+            reader.Close();
         }
 
         public DbAccesser()
         {
             this.ipAddress = CommonClassLib.Globals.InitParam.Postgres.IpAddress;
-            this.port = Postgres.Port.ToString();
-            this.userId = Postgres.UserName;
-            this.passWord = Postgres.Password;
-            this.db = Postgres.DbName;
+            this.port = InitParam.Postgres.Port.ToString();
+            this.userId = InitParam.Postgres.UserName;
+            this.passWord = InitParam.Postgres.Password;
+            this.db = InitParam.Postgres.DbName;
             // Connection string encoding used by every connection this class opens itself.
-            this.encoding = "UNICODE";
+            this.encoding = "UTF-8";
         }
 
         /// <summary>
@@ -185,6 +186,7 @@ namespace CommonProcessLib.DirectDbAccess.process
                     }
                     ret.Add(row);
                 }
+                reader.Close();
             }
             catch (Exception ex)
             {
@@ -218,6 +220,7 @@ namespace CommonProcessLib.DirectDbAccess.process
                     // The reader is drained before Commit so every statement in the SQL has run.
                     NpgsqlDataReader reader = command.ExecuteReader();
                     while (reader.Read()) ;
+                    reader.Close();
 
                     trn.Commit();
                 }

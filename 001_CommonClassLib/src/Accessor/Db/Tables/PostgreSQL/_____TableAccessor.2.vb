@@ -13,6 +13,7 @@ Namespace Accessor.Db.Tables.PostgreSQL
         ''' 操作対象テーブル名
         ''' </summary>
         Private Const TARGET_TABLE_NAME As String = "色マスター"
+        Public Const TABLE_NAME As String = TARGET_TABLE_NAME
 
         ''' <summary>
         ''' データセット操作

@@ -9,6 +9,7 @@ Namespace Accessor.Db.Tables.PostgreSQL
     Public Class 工程マスターTableAccessor
         Inherits PostgreSQLDbTableAccessor(Of 工程マスターTableDataSetType)
         Private Const TARGET_TABLE_NAME As String = "工程マスター"
+        Public Const TABLE_NAME As String = TARGET_TABLE_NAME
         Private Shared DATASET_CONTROLER As IDataSetControler(Of 工程マスターTableDataSetType) = New 工程マスターDataSetControler()
 
         Public Sub New(ByVal accessor As PostgreSQLDbAccessor)

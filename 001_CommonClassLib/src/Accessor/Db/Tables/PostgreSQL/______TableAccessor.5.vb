@@ -13,6 +13,7 @@ Namespace Accessor.Db.Tables.PostgreSQL
 
         ''' <summary>テーブル名</summary>
         Private Const TARGET_TABLE_NAME As String = "顧客マスター"
+        Public Const TABLE_NAME As String = TARGET_TABLE_NAME
 
         ''' <summary>テーブル操作クラス</summary>
         Private Shared DATASET_CONTROLER As IDataSetControler(Of Types.Db.Tables.PostgreSQL.顧客マスターTableDataSetType) = New 顧客マスターDataSetControler

@@ -9,6 +9,7 @@ Namespace Accessor.Db.Tables.PostgreSQL
     Public Class 材質硬度マスターTableAccessor
         Inherits PostgreSQLDbTableAccessor(Of 材質硬度マスターTableDataSetType)
         Private Const TARGET_TABLE_NAME As String = "材質硬度マスター"
+        Public Const TABLE_NAME As String = TARGET_TABLE_NAME
         Private Shared DATASET_CONTROLER As IDataSetControler(Of 材質硬度マスターTableDataSetType) = New 材質硬度マスターDataSetControler()
 
         Public Sub New(ByVal accessor As PostgreSQLDbAccessor)

@@ -18,6 +18,7 @@ Namespace Accessor.Db.Tables.PostgreSQL
         Inherits PostgreSQLDbTableAccessor(Of 入手資料マスターTableDataSetType)
 
         Private Const TARGET_TABLE_NAME As String = "入手資料マスター"
+        Public Const TABLE_NAME As String = TARGET_TABLE_NAME
         Private Shared DATASET_CONTROLER As IDataSetControler(Of 入手資料マスターTableDataSetType) = _
             New 入手資料マスターDataSetControler()
 

@@ -18,6 +18,7 @@ Namespace Accessor.Db.Tables.PostgreSQL
         Inherits PostgreSQLDbTableAccessor(Of 工数詳細マスターTableDataSetType)
 
         Private Const TARGET_TABLE_NAME As String = "工数詳細マスター"
+        Public Const TABLE_NAME As String = TARGET_TABLE_NAME
         Private Shared DATASET_CONTROLER As IDataSetControler(Of 工数詳細マスターTableDataSetType) = _
             New 工数詳細マスターDataSetControler()
 

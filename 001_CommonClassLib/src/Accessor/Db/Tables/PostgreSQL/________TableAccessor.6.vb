@@ -9,6 +9,7 @@ Namespace Accessor.Db.Tables.PostgreSQL
     Public Class 工程概要マスターTableAccessor
         Inherits PostgreSQLDbTableAccessor(Of 工程概要マスターTableDataSetType)
         Private Const TARGET_TABLE_NAME As String = "工程概要マスター"
+        Public Const TABLE_NAME As String = TARGET_TABLE_NAME
         Private Shared DATASET_CONTROLER As IDataSetControler(Of 工程概要マスターTableDataSetType) = New 工程概要マスターDataSetControler()
 
         Public Sub New(ByVal accessor As PostgreSQLDbAccessor)

@@ -13,6 +13,7 @@ Namespace Accessor.Db.Tables.PostgreSQL
 
         ''' <summary>テーブル名</summary>
         Private Const TARGET_TABLE_NAME As String = "訪問ランクマスター"
+        Public Const TABLE_NAME As String = TARGET_TABLE_NAME
 
         ''' <summary>テーブル操作クラス</summary>
         Private Shared DATASET_CONTROLER As IDataSetControler(Of Types.Db.Tables.PostgreSQL.訪問ランクマスターTableDataSetType) = New 訪問ランクマスターDataSetControler

@@ -9,6 +9,7 @@ Namespace Accessor.Db.Tables.PostgreSQL
     Public Class 日報データテーブルTableAccessor
         Inherits PostgreSQLDbTableAccessor(Of 日報データテーブルTableDataSetType)
         Private Const TARGET_TABLE_NAME As String = "日報データテーブル"
+        Public Const TABLE_NAME As String = TARGET_TABLE_NAME
         Private Shared DATASET_CONTROLER As IDataSetControler(Of 日報データテーブルTableDataSetType) = New 日報データテーブルDataSetControler()
 
         Public Sub New(ByVal accessor As PostgreSQLDbAccessor)

@@ -18,6 +18,7 @@ Namespace Accessor.Db.Tables.PostgreSQL
         ''' </summary>
         ''' <remarks></remarks>
         Private Const TARGET_TABLE_NAME As String = "メーカーマスター"
+        Public Const TABLE_NAME As String = TARGET_TABLE_NAME
 
         ''' <summary>
         ''' The field is Shared, so every accessor of this table uses the same controller instance,
