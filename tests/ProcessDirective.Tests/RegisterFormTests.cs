@@ -1,0 +1,194 @@
+using System;
+using System.IO;
+using System.Linq;
+using System.Windows.Forms;
+using CommonControlsLib.Controls;
+using NPOI.HSSF.UserModel;
+using NPOI.SS.UserModel;
+using Xunit;
+
+namespace ProcessDirective.Tests
+{
+    /// <summary>
+    /// 作業指示書登録 (RegisterForm) through its own handlers: save, look up, save again, new customer, the required-field check, Excel.
+    /// </summary>
+    public class RegisterFormTests
+    {
+        public RegisterFormTests()
+        {
+            TestEnv.Start();
+        }
+
+        private static RegisterForm Open()
+        {
+            var form = new RegisterForm();
+            using (var dialogs = new Dialogs())
+            {
+                TestEnv.Handler(form, "RegisterForm_Load");
+                Assert.Empty(dialogs.Messages);
+            }
+            return form;
+        }
+
+        private static T Control<T>(RegisterForm form, string name)
+        {
+            return TestEnv.Get<T>(form, name);
+        }
+
+        /// <summary>Picks an entry of a combo box as the user does (the form's SelectedIndexChanged handlers run).</summary>
+        private static void Choose(RegisterForm form, string combo, string name)
+        {
+            CustomComboBox cmb = Control<CustomComboBox>(form, combo);
+            cmb.SelectedIndex = cmb.FindStringExact(name);
+            Assert.NotEqual(-1, cmb.SelectedIndex);
+        }
+
+        /// <summary>Fills an instruction for customer 1 (contact, maker, sales rep 1) with two parts.</summary>
+        private static void Fill(RegisterForm form, string no)
+        {
+            Control<TextBox>(form, "txtDrctvNo").Text = no;
+            Choose(form, "cmbClient", "株式会社サンプル工業");
+            Choose(form, "cmbctctPerson", "鈴木 一郎");
+            Choose(form, "cmbMaker", "サンプル電機");
+            Choose(form, "cmbMakerUnit", "開発部");
+            Choose(form, "cmbOperate", "山田 太郎");
+            Control<TextBox>(form, "txtJobName").Text = "筐体試作";
+            Control<CustomComboBox>(form, "cmbHowToDelivery").Text = "持参";
+            Control<CustomComboBox>(form, "cmbGotData1").Text = "図面";
+            var parts = Control<ProcessDirectiveDataGridViewControl>(form, "dgvControl");
+            parts.Add(new object[] { null, null, "上ケース", "case_top.stl", "2", "1", "2", "1", null, "1", null });
+            parts.Add(new object[] { null, null, "下ケース", "case_bottom.stl", "3", "2", "1", null, "2", "2", "急ぎ" });
+        }
+
+        private static void Save(RegisterForm form, string message = "データ登録が完了しました")
+        {
+            using (var dialogs = new Dialogs())
+            {
+                TestEnv.Handler(form, "btnRegist_Click");
+                Assert.Equal(new[] { message }, dialogs.Messages);
+            }
+        }
+
+        [Fact]
+        public void A_new_instruction_with_two_parts_is_saved_and_read_back()
+        {
+            string no = TestEnv.NewNo();
+            using (var form = Open())
+            {
+                Fill(form, no);
+                Save(form);
+            }
+
+            Assert.Equal("筐体試作", TestEnv.Scalar("SELECT jobname FROM 業務マスター WHERE 指示書no = @p0 AND 顧客id = 1 AND 担当者id = 1 AND 社員id = 1 AND 入手資料id1 = '2'", no));
+            Assert.Equal("下ケース", TestEnv.Scalar("SELECT d.部品名称 FROM 業務詳細マスター d JOIN 業務マスター w USING (業務id) WHERE w.指示書no = @p0 AND d.業務詳細id = 2 AND d.個数 = 3 AND d.手配先id = '2'", no));
+
+            using (var form = Open())
+            {
+                Control<TextBox>(form, "txtDrctvNo").Text = no;
+                TestEnv.Handler(form, "btnDirectiveNoSrch_Click");
+
+                Assert.Equal("株式会社サンプル工業", Control<CustomComboBox>(form, "cmbClient").Text);
+                Assert.Equal("03-0000-0011", Control<CustomTextBox>(form, "txtTelNo").Text);
+                Assert.Equal("筐体試作", Control<TextBox>(form, "txtJobName").Text);
+                Assert.Equal("1", Control<CustomComboBox>(form, "cmbOperate").SelectedItem.Id);
+                Assert.Equal("図面", Control<CustomComboBox>(form, "cmbGotData1").Text);
+                DataGridView grid = Control<DataGridView>(form, "dgvPartsInfo");
+                Assert.Equal(new[] { "上ケース", "下ケース" }, grid.Rows.Cast<DataGridViewRow>().Where(row => !row.IsNewRow).Select(row => (string)row.Cells[2].Value));
+                Assert.Equal("黒", grid.Rows[0].Cells[6].FormattedValue);
+                Assert.Equal("下ケース", Control<CustomTextBox>(form, "txtParts2").Text);
+            }
+        }
+
+        [Fact]
+        public void An_instruction_looked_up_changed_and_saved_again_is_replaced_not_doubled()
+        {
+            string no = TestEnv.NewNo();
+            using (var form = Open())
+            {
+                Fill(form, no);
+                Save(form);
+            }
+            int id = (int)TestEnv.Scalar("SELECT 業務id FROM 業務マスター WHERE 指示書no = @p0", no);
+            TestEnv.Scalar("UPDATE 業務マスター SET 作業終了日 = CURRENT_DATE WHERE 業務id = @p0", id);
+
+            using (var form = Open())
+            {
+                Control<TextBox>(form, "txtDrctvNo").Text = no;
+                TestEnv.Handler(form, "btnDirectiveNoSrch_Click");
+                Control<TextBox>(form, "txtJobName").Text = "筐体試作 2版";
+                Control<DataGridView>(form, "dgvPartsInfo").Rows[1].Cells[2].Value = "下ケース改";
+                Save(form);
+            }
+
+            Assert.Equal(1L, TestEnv.Scalar("SELECT COUNT(*) FROM 業務マスター WHERE 指示書no = @p0 AND 業務id = @p1 AND jobname = '筐体試作 2版' AND 作業終了日 = CURRENT_DATE", no, id));
+            Assert.Equal("上ケース,下ケース改", TestEnv.Scalar("SELECT string_agg(部品名称, ',' ORDER BY 業務詳細id) FROM 業務詳細マスター WHERE 業務id = @p0", id));
+        }
+
+        [Fact]
+        public void A_new_customer_name_creates_its_master_rows()
+        {
+            string no = TestEnv.NewNo(), client = "新規顧客" + no;
+            using (var form = Open())
+            {
+                Control<TextBox>(form, "txtDrctvNo").Text = no;
+                Control<CustomComboBox>(form, "cmbClient").Text = client;
+                Control<CustomComboBox>(form, "cmbctctPerson").Text = "佐藤 三郎";
+                Control<CustomTextBox>(form, "txtTelNo").Text = "045-000-0000";
+                Control<CustomComboBox>(form, "cmbMaker").Text = "新メーカー";
+                Choose(form, "cmbOperate", "山田 太郎");
+                Control<TextBox>(form, "txtJobName").Text = "治具製作";
+                Save(form);
+            }
+
+            int clientId = (int)TestEnv.Scalar("SELECT 顧客id FROM 顧客マスター WHERE 会社名 = @p0 AND 取引区分 = '1'", client);
+            Assert.Equal("045-000-0000", TestEnv.Scalar("SELECT 電話番号 FROM 顧客担当者マスター WHERE 顧客id = @p0 AND 担当者id = 1 AND 氏名 = '佐藤 三郎'", clientId));
+            Assert.Equal("新メーカー", TestEnv.Scalar("SELECT メーカー名 FROM メーカーマスター WHERE 顧客id = @p0", clientId));
+            Assert.Equal("F", TestEnv.Scalar("SELECT ランク FROM 顧客ランクマスター WHERE 顧客id = @p0 AND 営業担当者id = 1", clientId));
+            Assert.Equal(clientId, TestEnv.Scalar("SELECT 顧客id FROM 業務マスター WHERE 指示書no = @p0 AND 担当者id = 1", no));
+        }
+
+        [Fact]
+        public void An_empty_job_name_is_refused_with_its_message_and_nothing_is_saved()
+        {
+            string no = TestEnv.NewNo();
+            using (var form = Open())
+            {
+                Fill(form, no);
+                Control<TextBox>(form, "txtJobName").Text = "";
+                Save(form, "JOBnameを入力して下さい。");
+            }
+
+            Assert.Equal(0L, TestEnv.Scalar("SELECT COUNT(*) FROM 業務マスター WHERE 指示書no = @p0", no));
+        }
+
+        [Fact]
+        public void The_Excel_sheet_of_a_two_part_instruction_holds_its_fields_and_parts()
+        {
+            string no = TestEnv.NewNo();
+            string folder = Path.Combine(Path.GetTempPath(), no);
+            Directory.CreateDirectory(Path.Combine(folder, "production"));
+            using (var form = Open())
+            {
+                Fill(form, no);
+                Control<TextBox>(form, "txtDataFolder").Text = folder;
+                using (var dialogs = new Dialogs())
+                {
+                    TestEnv.Handler(form, "btnOutputExcel_Click");
+                    Assert.EndsWith("に出力しました", Assert.Single(dialogs.Messages));
+                }
+            }
+
+            using (var file = File.OpenRead(Path.Combine(folder, "production", no + ".xls")))
+            {
+                ISheet sheet = new HSSFWorkbook(file).GetSheetAt(0);
+                Func<int, int, string> cell = (row, col) => sheet.GetRow(row - 1).GetCell(col - 1).StringCellValue;
+                Assert.Equal("株式会社サンプル工業", cell(3, 2));
+                Assert.Equal("筐体試作", cell(5, 2));
+                Assert.Equal("鈴木 一郎", cell(8, 2));
+                Assert.Equal(no, cell(26, 2));
+                Assert.Equal(new[] { "上ケース", "case_top.stl", "2", "ABSライク", "黒", "サンドブラスト", "", "社内" }, Enumerable.Range(1, 8).Select(col => cell(30, col)));
+                Assert.Equal("下ケース", cell(31, 1));
+            }
+        }
+    }
+}

@@ -1,0 +1,75 @@
+using System;
+using System.Collections.Generic;
+using System.IO;
+using System.Linq;
+using System.Reflection;
+using System.Runtime.InteropServices;
+using System.Windows.Forms;
+using CommonClassLib;
+using CommonClassLib.Initialize;
+
+namespace SalesList.Tests
+{
+    /// <summary>Start-up as the program does it, its private members, and answers to the windows the code opens.</summary>
+    static class TestSupport
+    {
+        public static readonly Assembly Program = typeof(PayMaster.PayMaster).Assembly;
+
+        public static void InitGlobals()
+        {
+            Globals.InitParam = new InitializingInfo(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, Globals.InitFileName));
+            Globals.InitParam.Read();
+            Globals.Accessor.Initialize(Globals.InitParam);
+        }
+
+        /// <summary>Mono keeps the process arguments that Environment.GetCommandLineArgs returns here.</summary>
+        [DllImport("__Internal")]
+        static extern int mono_runtime_set_main_args(int argc, string[] argv);
+
+        /// <summary>Runs the action with the given command line, then puts the real one back.</summary>
+        public static void WithCommandLine(string[] args, Action action)
+        {
+            string[] saved = Environment.GetCommandLineArgs();
+            mono_runtime_set_main_args(args.Length, args);
+            try { action(); }
+            finally { mono_runtime_set_main_args(saved.Length, saved); }
+        }
+
+        public static T Get<T>(object target, string name)
+        {
+            return (T)target.GetType().GetField(name, BindingFlags.Instance | BindingFlags.NonPublic | BindingFlags.Public).GetValue(target);
+        }
+
+        public static object Call(object target, string name, params object[] args)
+        {
+            Type type = target as Type ?? target.GetType();
+            MethodInfo method = type.GetMethod(name, BindingFlags.Instance | BindingFlags.Static | BindingFlags.NonPublic | BindingFlags.Public);
+            try { return method.Invoke(target is Type ? null : target, args); }
+            catch (TargetInvocationException e) { throw e.InnerException; }
+        }
+
+        /// <summary>Runs the action while a timer in its modal loops looks at each window it opens, then closes it; returns the texts those windows held.</summary>
+        public static List<string> Answering(Action action, Action<Form> look = null)
+        {
+            var texts = new List<string>();
+            var known = new HashSet<Form>(Application.OpenForms.Cast<Form>());
+            using (var timer = new Timer { Interval = 200 })
+            {
+                timer.Tick += (s, e) =>
+                {
+                    foreach (Form f in Application.OpenForms.Cast<Form>().Where(f => !known.Contains(f)).ToList())
+                    {
+                        texts.AddRange(f.GetType().GetFields(BindingFlags.Instance | BindingFlags.NonPublic)
+                            .Where(fi => fi.FieldType == typeof(string)).Select(fi => (string)fi.GetValue(f)).Where(t => !string.IsNullOrEmpty(t)));
+                        texts.Add(f.Text);
+                        if (look != null) look(f);
+                        f.Close();
+                    }
+                };
+                timer.Start();
+                action();
+            }
+            return texts;
+        }
+    }
+}
