@@ -10,4 +10,4 @@ if [ -z "${DISPLAY:-}" ]; then
   sleep 1
 fi
 dotnet build PaymentSuite.slnx -nologo -v q
-dotnet test PaymentSuite.slnx --no-build -nologo
+dotnet test PaymentSuite.slnx --no-build -nologo -m:1
