@@ -7,6 +7,7 @@ namespace MasutaMentenansu.MasterCustomerReg
     {
         Type_Insert,
         Type_Updata,
-        Type_ReadOnly
+        Type_ReadOnly,
+        ReferenceSalesDialog
     }
 }

@@ -36,7 +36,7 @@ namespace PayMaster
                 string initFilePath = Path.GetDirectoryName(Assembly.GetEntryAssembly().Location) + "\\" + Globals.InitFileName;
                 Globals.InitParam = new InitializingInfo(initFilePath);
                 Globals.InitParam.Read();
-                Globals.Accessor = new CommonClassLib.Accessor.Accessor(Globals.InitParam);
+                Globals.Accessor.Initialize(Globals.InitParam);
 
                 string[] args = Environment.GetCommandLineArgs();
                 if (args.Length == 1)

@@ -1,7 +1,7 @@
 using System;
 using System.Collections.Generic;
 using System.Windows.Forms;
-using CommonClassLib.Globals;
+using CommonClassLib;
 using CommonClassLib.Db;
 using System.Data;
 using System.IO;

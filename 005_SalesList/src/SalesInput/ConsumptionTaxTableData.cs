@@ -1,14 +1,10 @@
 using System;
-using CommonClassLib.Process;
-using CommonClassLib.DBAccess;
 using CommonClassLib.Types;
 using CommonControlsLib.Controls;
-using CommonControlsLib.Process;
 using System.Windows.Forms;
 
 using CommonClassLib;
 using CommonProcessLib.Process;
-using CommonControlsLib.Interface;
 using CommonClassLib.Accessor;
 using CommonProcessLib.Types;
 using SalesInput;

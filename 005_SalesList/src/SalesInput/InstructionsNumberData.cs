@@ -1,15 +1,11 @@
 using System;
 using System.Collections.Generic;
 using CommonClassLib;
-using CommonClassLib.Process;
-using CommonClassLib.DBAccess;
 using CommonClassLib.Types;
 using CommonControlsLib.Controls;
-using CommonControlsLib.Process;
 using System.Windows.Forms;
 
 using CommonProcessLib.Process;
-using CommonControlsLib.Interface;
 using CommonClassLib.Accessor;
 using CommonProcessLib.Types;
 using SalesInput;

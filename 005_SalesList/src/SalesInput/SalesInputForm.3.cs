@@ -5,18 +5,10 @@ using System.Globalization;
 using System.Windows.Forms;
 using System.Text;
 using CommonControlsLib.Controls;
-using DatType.CommonData.CommonClassData;
-using DatType.DataSearch;
 using DatType.MasterCustomerReg;
-using DatType.MasterModelReg;
-using DatType.MasterMonthlyExchangeRate;
-using DatType.MasterReserchBilling;
-using DatType.MasterStaffReg;
-using DatType.SalesEntry;
-using DatType.Tax;
 using MasutaMentenansu;
 using CommonProcessLib;
-using CommonClassLib.Globals;
+using static CommonClassLib.Globals;
 using CommonProcessLib.ExcelOutput;
 
 

@@ -6,12 +6,8 @@ using System.Collections.Generic;
 using CommonClassLib.Db;
 using CommonControlsLib.Controls;
 using CommonProcessLib;
-using CommonProcessLib.ExceptionManagement;
 
 using DatType.MasterCustomerReg;
-using DatType.MasterConsumptionTaxTable;
-using DatType.TransactionSales;
-using DatType.TransactionSalesDetails;
 
 namespace SalesInput
 {
@@ -264,7 +260,7 @@ namespace SalesInput
                         grid.Rows[e.RowIndex].Cells[e.ColumnIndex].Value = 0;
                         target.UnitPrice = new double?(0.0);
                         setUnitPrice();
-                        grid.Columns[clm_UnitPrice.Name].DefaultCellStyle.Format = this.clmUnitPriceDefaultCellStyleFormat_EnDouble;
+                        grid.Columns[clm_UnitPrice.Name].DefaultCellStyle.Format = clmUnitPriceDefaultCellStyleFormat_EnDouble;
                         return;
                     }
 
@@ -277,11 +273,11 @@ namespace SalesInput
                     if (!str.Equals("2"))
                     {
                         target.UnitPrice = new double?(money);
-                        target.UnitPriceTax = new double?(money * this._consumptionTaxTableData.消費税);
+                        target.UnitPriceTax = new double?(money * (double)this._consumptionTaxTableData.消費税);
                     }
                     else
                     {
-                        double num4 = money / this._consumptionTaxTableData.税;
+                        double num4 = money / (double)this._consumptionTaxTableData.税;
                         int num5 = this.setFraction(num4);
                         target.UnitPrice = new double?(money - (double)num5);
                         target.UnitPriceTax = new double?(money);
@@ -290,7 +286,7 @@ namespace SalesInput
                     {
                         // The display format is reset here and again after recalculation, so the
                         // cell leaves N2 edit mode on every path.
-                        grid.Columns[clm_UnitPrice.Name].DefaultCellStyle.Format = this.clmUnitPriceDefaultCellStyleFormat_EnDouble;
+                        grid.Columns[clm_UnitPrice.Name].DefaultCellStyle.Format = clmUnitPriceDefaultCellStyleFormat_EnDouble;
                         double? num2 = this._instructionsNumberData.salesListDatas[RowIndex].UnitPrice;
                         double valueOrDefault = num2.GetValueOrDefault();
                         double? num3 = target.UnitPrice;
@@ -306,7 +302,7 @@ namespace SalesInput
 
                     this.setUnitPrice();
                     // Restores the normal price format after the N2 format set for editing.
-                    grid.Columns[clm_UnitPrice.Name].DefaultCellStyle.Format = this.clmUnitPriceDefaultCellStyleFormat_EnDouble;
+                    grid.Columns[clm_UnitPrice.Name].DefaultCellStyle.Format = clmUnitPriceDefaultCellStyleFormat_EnDouble;
                 }
                 else if (columnName.Equals(clm_Remarks.Name))
                 {
@@ -686,7 +682,7 @@ namespace SalesInput
                     // inclusive amount, and the net amount is the rounded inclusive amount minus
                     // that tax. With a price of 110, quantity 3 and a tax share of 10 per unit,
                     // the net is 330 - 30 = 300.
-                    if (type == _UnitPriceType.UnitPriceTypeNone)
+                    if (type == _UnitPriceType.UnitPriceTypeA)
                     {
                         data.UnitPriceTax = new double?(this.setRate(data.UnitPriceTax.Value));
                         UnitPriceTax = data.UnitPriceTax.Value;
@@ -724,7 +720,7 @@ namespace SalesInput
                         UnitPriceTax = data.UnitPrice.Value;
                         // The tax is rounded per line, and the inclusive amount is rounded again
                         // after the tax is added.
-                        conTax = this.setFraction(UnitPriceTax * data.Quantity.Value * this._consumptionTaxTableData.税率);
+                        conTax = this.setFraction(UnitPriceTax * data.Quantity.Value * (double)this._consumptionTaxTableData.税率);
                         num2 += this.setFraction(conTax + UnitPriceTax * data.Quantity.Value);
 
                         if (rbn_En.Checked)
@@ -789,7 +785,7 @@ namespace SalesInput
 
             // The tax-inclusive mode shows "-" for the total tax field. Yen totals drop decimals
             // through the long cast.
-            if (type == _UnitPriceType.UnitPriceTypeNone)
+            if (type == _UnitPriceType.UnitPriceTypeA)
             {
                 this.tbx_TotalTax.Text = "-";
             }
@@ -807,7 +803,7 @@ namespace SalesInput
             // rounding.
             if (_UnitPriceType.UnitPriceTypeD == type)
             {
-                num3 = this.setFraction(BillingPrice * this._consumptionTaxTableData.税率);
+                num3 = this.setFraction(BillingPrice * (double)this._consumptionTaxTableData.税率);
             }
             this.txb_Amount_Hidde.Text = string.Format(StringFormat, num3);
             int tmpDiscount = 0;

@@ -8,7 +8,6 @@ using CommonProcessLib;
 using CommonClassLib;
 using CommonClassLib.Db;
 using System.Security;
-using PayMaster.Forms;
 using MasutaMentenansu;
 
 namespace SalesInput

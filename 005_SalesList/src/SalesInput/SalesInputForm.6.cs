@@ -38,6 +38,18 @@ namespace SalesInput
         /// ドル表記で金額を表記する際に使う
         /// </summary>
         private static string DolStringFormat = "$ {0:#,0.00}";
+
+        private SalesInputFormType _type;
+        private List<SalesInputData> _SalesListDatas, _DeleteSalesListDatas, _copyBuffer;
+        private List<int> _ProvisionalIDList;
+        private bool _isClose, _isRate, _isInstructionsNumber;
+        private int _SlipNum;
+        private InstructionsNumberData _instructionsNumberData;
+        private SalesInputDataForTerms _searchData;
+        private DataRowCollection _DetailDatas;
+        private MasterCustomerRegData _MasterCustomerRegData;
+        private ConsumptionTaxTableData _consumptionTaxTableData;
+        private BillingMasterData _billingMasterData;
         
         #endregion
 

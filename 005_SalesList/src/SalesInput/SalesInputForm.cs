@@ -722,7 +722,7 @@ namespace SalesInput
                 // Only staff returned by GetWithoutGoOffWorkDay appear in the combo box. The true
                 // argument on the next line presumably adds a blank entry, since "0" is selected
                 // when there is no rep.
-                foreach (StaffData sd in Process.StaffInfo.GetWithoutGoOffWorkDay())
+                foreach (StaffData sd in StaffInfo.GetWithoutGoOffWorkDay())
                 {
                     rows.Add(sd.Get社員());
                 }

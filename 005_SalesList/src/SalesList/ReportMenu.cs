@@ -4,7 +4,7 @@ using CommonProcessLib;
 using CommonProcessLib.ExcelOutput;
 using PayMaster.Properties;
 using SalesInput;
-using SalesList.SellTakesResidual;
+using SellTakesResidual;
 using System;
 using System.Collections.Generic;
 using System.Windows.Forms;

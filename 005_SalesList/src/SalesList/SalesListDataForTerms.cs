@@ -1,6 +1,5 @@
 using System;
 using CommonClassLib;
-using CommonClassLib.Process;
 
 namespace SalesList
 {

@@ -308,7 +308,7 @@ namespace SalesList
                 // An existing file with the same name is overwritten. Reissuing with the same
                 // invoice number, name, date and mark replaces the earlier output.
                 File.Copy(copyFromFile, copyToFile, true);
-                int startPosY = this.InvoicePrintingStartPosY;
+                int startPosY = InvoicePrintingStartPosY;
                 excelObj = new ExcelObject(false, false, copyToFile);
                 int size = _SalesListDatas.Count;
                 int DetailRowCount = 0;

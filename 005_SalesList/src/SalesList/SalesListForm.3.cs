@@ -10,9 +10,6 @@ using System.Windows.Forms;
 using CommonClassLib;
 using CommonClassLib.Db;
 using CommonProcessLib;
-using CommonProcessLib.CommonControls.DataGridControl;
-using CommonProcessLib.CommonDialog;
-using CommonProcessLib.CommonInterface;
 using CommonProcessLib.ExcelOutput;
 
 namespace SalesList

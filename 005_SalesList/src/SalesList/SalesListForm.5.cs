@@ -1,15 +1,11 @@
 using System;
 using System.Drawing;
 using System.Windows.Forms;
-using CommonClassLib.Process;
 using CommonClassLib.Types;
 using CommonControlsLib.Controls;
-using CommonControlsLib.Interface;
 using CommonProcessLib.Process;
 using CommonProcessLib.Types;
-using MasutaMentenansu.MasutaInput;
 using PayMaster.Properties;
-using Common;
 
 namespace SalesList
 {
@@ -19,6 +15,14 @@ namespace SalesList
         /// 売上一覧で選択していた行を記録しておくセパレータ文字列
         /// </summary>
         private static string SalesListDatasKeyFormat = "{0},{1}";
+
+        private const string EN_FORMAT = "\\ {0:#,0}";
+        private const string DOLLAR_FORMAT = "$ {0:#,0.00}";
+        private System.Collections.Generic.Dictionary<string, SalesListDatas> _SalesListDatas;
+        private SalesListDataForTerms _searchData;
+        private SalesInput.BillingMasterData _billingMasterData;
+        private System.Data.DataRowCollection _DetailDatas, _単位データ;
+        private System.Collections.Generic.Dictionary<int, SalesListTableSearchPattern> _SalesListTableSearchPatterns;
 
         /// <summary>
         /// 消費税文言が書かれる列

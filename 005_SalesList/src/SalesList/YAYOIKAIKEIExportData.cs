@@ -1,5 +1,4 @@
 using CommonClassLib;
-using CommonClassLib.Process;
 
 namespace SalesList
 {
