@@ -71,5 +71,14 @@ namespace SalesList.Tests
             }
             return texts;
         }
+
+        /// <summary>Answers an open/save file dialog (Mono's dialog form) as a user would: the path into its file-name box, then its Open/Save button.</summary>
+        public static void ChooseFile(Form dialog, string path)
+        {
+            Func<Control, IEnumerable<Control>> all = null;
+            all = c => c.Controls.Cast<Control>().SelectMany(x => new[] { x }.Concat(all(x)));
+            all(dialog).OfType<ComboBox>().Single(c => c.DropDownStyle == ComboBoxStyle.DropDown).Text = path;
+            ((Button)dialog.AcceptButton).PerformClick();
+        }
     }
 }
