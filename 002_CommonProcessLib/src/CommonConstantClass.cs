@@ -7,6 +7,7 @@ using System.Drawing;
 using System.Drawing.Printing;
 using System.Text.RegularExpressions;
 using System.IO;
+using Excel = Microsoft.Office.Interop.Excel;
 using static CommonClassLib.Globals.Accessor;
 using CommonClassLib.Accessor.Db.Tables.PostgreSQL;
 using CommonClassLib.Types.Db.Tables.PostgreSQL;

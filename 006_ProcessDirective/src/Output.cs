@@ -1,6 +1,3 @@
-using CommonClassLib.UserInformation;
-using CommonControlsLib.WinControls;
-using Excel;
 namespace ProcessDirective
 {
     /// <summary>

@@ -3,10 +3,8 @@ using System.Collections.Generic;
 using System.Linq;
 using System.Windows.Forms;
 using CommonProcessLib.Control.DataGridViewControl;
-using CommonProcessLib.Control.KeyEvent;
 using CommonProcessLib.Control.ControlData;
 using System.Data;
-using CommonProcessLib.Tables.General;
 
 namespace ProcessDirective
 {

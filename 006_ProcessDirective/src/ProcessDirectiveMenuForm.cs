@@ -2,7 +2,7 @@ namespace ProcessDirective
 {
   using System;
   using System.Windows.Forms;
-  using CommonClassLib.Globals;
+  using static CommonClassLib.Globals;
 
   /// <summary>
   /// 作業指示メインメニュ画面クラス

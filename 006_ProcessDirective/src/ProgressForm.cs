@@ -3,18 +3,16 @@ using System.Collections.Generic;
 using System.ComponentModel;
 using System.Data;
 using System.Drawing;
+using Color = System.Drawing.Color;
 using System.Reflection;
 using System.Windows.Forms;
 
 using CommonClassLib.Types.Db.Tables.PostgreSQL;
-using CommonClassLib.Globals;
-using CommonClassLib.Execptions;
-using CommonProcessLib.Execptions;
+using static CommonClassLib.Globals;
 using CommonProcessLib.Process;
 using CommonProcessLib;
 using CommonProcessLib.CustomControl.DataGridViewMaskedTextBox;
 using CommonClassLib.Db;
-using CommonClassLib.Types.Db.Views.PostgreSQL;
 using CommonProcessLib.DirectDbAccess.process;
 using CommonProcessLib.Types;
 
@@ -786,7 +784,7 @@ namespace ProcessDirective
                 {
                     psnInCharge = (int)rowData.担当者ID.Value;
                 }
-                ClientPersonInChargeData psnInChargeData = CommonProcessLib.Process.ClientPersonInCharge.GetCIPDatas(psnInCharge);
+                ClientPersonInChargeData psnInChargeData = CommonProcessLib.Process.ClientPersonInCharge.GetCIPDatas(rowData.顧客ID.GetValueOrDefault(), psnInCharge);
 
                 // データ設定
                 object[] rowObjects = new object[ROW_NUM];

@@ -1,9 +1,6 @@
 using System;
 using System.Windows.Forms;
-using CommonClassLib.Setting;
-using CommonClassLib.Util;
 using CommonClassLib;
-using CommonClassLib.Exception;
 using CommonClassLib.Db;
 using ProcessDirective.SubWindow;
 using System.Data;

@@ -1,4 +1,3 @@
-using CommonClassLib.UserInformation;
 using CommonProcessLib;
 using System.Windows.Forms;
 

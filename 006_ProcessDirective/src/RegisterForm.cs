@@ -6,8 +6,7 @@ using System.Drawing;
 using System.IO;
 using System.Windows.Forms;
 
-using CommonClassLib.Globals;
-using CommonClassLib.Func.Settings;
+using static CommonClassLib.Globals;
 using CommonClassLib.Types.Db;
 using CommonClassLib.Types.Db.Tables.PostgreSQL;
 using CommonProcessLib.DirectDbAccess.process;

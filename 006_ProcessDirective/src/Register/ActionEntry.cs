@@ -4,7 +4,7 @@ using System.Collections.Generic;
 using CommonClassLib.Types.Db.Tables.PostgreSQL;
 using CommonClassLib.Accessor.Db.Tables.PostgreSQL;
 
-using CommonClassLib.Globals;
+using static CommonClassLib.Globals;
 
 namespace ProcessDirective.Register
 {

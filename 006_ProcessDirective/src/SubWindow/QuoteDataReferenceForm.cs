@@ -5,7 +5,7 @@ using System.Collections.Generic;
 using System.Data;
 using System.Windows.Forms;
 
-using CommonClassLib.Globals;
+using static CommonClassLib.Globals;
 using CommonClassLib.Db;
 
 namespace ProcessDirective.SubWindow

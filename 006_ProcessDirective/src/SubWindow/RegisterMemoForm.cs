@@ -4,7 +4,7 @@ using System.Windows.Forms;
 
 using CommonProcessLib;
 
-using CommonClassLib.Globals;
+using static CommonClassLib.Globals;
 
 namespace ProcessDirective.SubWindow
 {

@@ -166,7 +166,7 @@ Namespace Accessor.Db.Tables.PostgreSQL
 
             If 集計日無しフラグ = False Then
 
-                condition = "指示書no like '_______' AND ((TO_CHAR (集計日,'YYYY/MM/DD') >= '" & 集計開始日.ToString("d") & "' AND TO_CHAR (集計日,'YYYY/MM/DD') <= '" & 集計終了日.ToString("d") & "') OR 集計日 ISNULL) " & " ORDER BY 指示書no ASC"
+                condition = "指示書no like '_______' AND ((TO_CHAR (集計日,'YYYY/MM/DD') >= '" & 集計開始日.ToString("yyyy/MM/dd", System.Globalization.CultureInfo.InvariantCulture) & "' AND TO_CHAR (集計日,'YYYY/MM/DD') <= '" & 集計終了日.ToString("yyyy/MM/dd", System.Globalization.CultureInfo.InvariantCulture) & "') OR 集計日 ISNULL) " & " ORDER BY 指示書no ASC"
 
             Else
                 condition = "指示書no like '_______' AND (集計日 ISNULL)" & " ORDER BY 指示書no ASC"
