@@ -347,10 +347,10 @@ namespace SalesList
             txb_EstimatedNum.Text = data.見積番号;
             if (data.請求先 != null)
             {
-                cmb_CustomersData.SelectedItem.Id = data.請求先.Value.ToString();
+                cmb_CustomersData.ItemSelect(data.請求先.Value.ToString());
             }
             txb_InstructionsNo.Text = data.指示書番号;
-            tbx_InvoiceNumber.Text = data.指示書番号;
+            tbx_InvoiceNumber.Text = data.請求書番号.ToString();
 
             if (data.納品書発行状態.Equals("0"))
             {
