@@ -25,10 +25,12 @@ namespace SalesInput
                 int SalesListDatasCount = this._SalesListDatas.Count;
                 int RowIndex = e.RowIndex;
 
-                // The grid's placeholder new row has no backing entry yet, so edits on it are
-                // ignored until it becomes a real row.
+                // The grid's placeholder new row has no backing entry yet. Mono ends the edit of a
+                // typed new row before it becomes a real row (its cells read empty until then), so
+                // the edit is handled again once it is one.
                 if (grid.Rows[e.RowIndex].IsNewRow)
                 {
+                    BeginInvoke(new Action(() => { if (!grid.Rows[e.RowIndex].IsNewRow) grid_CellEndEdit(sender, e); }));
                     return;
                 }
 

@@ -851,6 +851,15 @@ namespace SalesInput
                     }
                     this.ProcessTabKey(true);
                 }
+                // Mono deletes the selected rows on Delete without raising UserDeletingRow, so their
+                // lines leave the list here first, from the last row up.
+                if (e.KeyCode == Keys.Delete && ActiveControl == grid && !grid.IsCurrentCellInEditMode)
+                {
+                    for (int i = grid.Rows.Count - 1; i >= 0; i--)
+                    {
+                        if (grid.Rows[i].Selected) grid_UserDeletingRow(grid, new DataGridViewRowCancelEventArgs(grid.Rows[i]));
+                    }
+                }
             }
             catch (Exception Ex)
             {
