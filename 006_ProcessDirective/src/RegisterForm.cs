@@ -39,8 +39,12 @@ namespace ProcessDirective
                 {
                     return;
                 }
-                // インデックスにインデックス番号代入
-                dgvPartsInfo.Rows[index].Cells[1].Value = index + 1;
+                // インデックスにインデックス番号代入(Mono は同じ値の代入でも CellValueChanged を起こし、新規行には値が残らないので、
+                // 入力行の番号が変わる時だけ)
+                if (!dgvPartsInfo.Rows[index].IsNewRow && !object.Equals(dgvPartsInfo.Rows[index].Cells[1].Value, index + 1))
+                {
+                    dgvPartsInfo.Rows[index].Cells[1].Value = index + 1;
+                }
                 // 入力フラグがtrueかつ部品番号テキストボックスがnullの場合
                 if (this.initFlag && this.partsTexts[index] == null) 
                 {

@@ -102,7 +102,9 @@ namespace ProcessDirective
             foreach (string header in COLUMN_HEADERS)
             {
                 this.dgvSummary.Columns.Add(header, header);
+                this.dgvSummary.Columns[header].Width = this.dgvSummary.Columns.Count <= 2 ? 120 : 40;
             }
+            this.dgvSummary.Columns["集計日"].Width = 80;
             this.btnExit.Location = new System.Drawing.Point(681, 550);
             this.btnExit.Name = "btnExit";
             this.btnExit.Size = new System.Drawing.Size(107, 51);

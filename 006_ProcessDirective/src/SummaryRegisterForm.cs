@@ -129,6 +129,10 @@ namespace ProcessDirective
                 this.dgvCount.Columns.Add(header, header);
             }
             this.dgvCount.Columns.Add(new System.Windows.Forms.DataGridViewCheckBoxColumn() { Name = "サンプル", HeaderText = "サンプル" });
+            foreach (System.Windows.Forms.DataGridViewColumn column in this.dgvCount.Columns)
+            {
+                column.Width = 55;
+            }
             this.dgvCount.CellValidating += new System.Windows.Forms.DataGridViewCellValidatingEventHandler(this.dgvCount_CellValidating);
             this.btnRegist.Location = new System.Drawing.Point(450, 345);
             this.btnRegist.Name = "btnRegist";

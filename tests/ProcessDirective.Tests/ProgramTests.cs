@@ -1,19 +1,21 @@
 using System;
 using System.Diagnostics;
 using System.Linq;
+using System.Runtime.InteropServices;
+using System.Text;
 using System.Threading;
 using Xunit;
 
 namespace ProcessDirective.Tests
 {
     /// <summary>
-    /// The start as a user runs it (mono ProcessDirective.exe [staff id]); the windows it opens are read from the X display.
+    /// The start as a user runs it (mono ProcessDirective.exe [staff id]) on an X display of its own; the windows it opens are read from that display.
     /// </summary>
     public class ProgramTests
     {
         /// <summary>
-        /// Starts the program on a display of its own, waits until a window whose name contains <paramref name="expected"/>
-        /// is shown (or 20 seconds), then ends it and returns the names of the shown windows.
+        /// Starts the program on a display of its own, waits until it has a window whose name contains <paramref name="expected"/>
+        /// (or 20 seconds), then ends it and returns the names of the top-level windows.
         /// </summary>
         private static string[] Start(string args, string expected)
         {
@@ -41,30 +43,46 @@ namespace ProcessDirective.Tests
             }
         }
 
-        /// <summary>The names (_NET_WM_NAME) of the shown top-level windows of a display.</summary>
+        /// <summary>The names (_NET_WM_NAME) of the top-level windows of a display, read through libX11.</summary>
         private static string[] Windows(string display)
         {
-            return Run("xwininfo", "-display " + display + " -root -children").Split('\n').Select(line => line.Trim().Split(' ')[0]).Where(id => id.StartsWith("0x"))
-                .Where(id => Run("xwininfo", "-display " + display + " -id " + id).Contains("IsViewable"))
-                .Select(id => Run("xprop", "-display " + display + " -id " + id + " _NET_WM_NAME")).ToArray();
-        }
-
-        private static string Run(string file, string args)
-        {
-            using (Process p = Process.Start(new ProcessStartInfo(file, args) { UseShellExecute = false, RedirectStandardOutput = true, RedirectStandardError = true }))
+            IntPtr x = XOpenDisplay(display), root, parent, children, type, items, after, data;
+            if (x == IntPtr.Zero) return new string[0];
+            try
             {
-                string output = p.StandardOutput.ReadToEnd();
-                p.WaitForExit();
-                return output;
+                int count, format;
+                XQueryTree(x, XDefaultRootWindow(x), out root, out parent, out children, out count);
+                IntPtr[] windows = new IntPtr[count];
+                if (count > 0) Marshal.Copy(children, windows, 0, count);
+                IntPtr name = XInternAtom(x, "_NET_WM_NAME", false);
+                return windows.Select(w =>
+                {
+                    XGetWindowProperty(x, w, name, IntPtr.Zero, (IntPtr)1024, false, IntPtr.Zero, out type, out format, out items, out after, out data);
+                    byte[] text = new byte[(int)items];
+                    if (data != IntPtr.Zero) Marshal.Copy(data, text, 0, text.Length);
+                    return Encoding.UTF8.GetString(text);
+                }).ToArray();
+            }
+            finally
+            {
+                XCloseDisplay(x);
             }
         }
+
+        [DllImport("libX11.so.6")] private static extern IntPtr XOpenDisplay(string name);
+        [DllImport("libX11.so.6")] private static extern int XCloseDisplay(IntPtr display);
+        [DllImport("libX11.so.6")] private static extern IntPtr XDefaultRootWindow(IntPtr display);
+        [DllImport("libX11.so.6")] private static extern IntPtr XInternAtom(IntPtr display, string name, bool onlyIfExists);
+        [DllImport("libX11.so.6")] private static extern int XQueryTree(IntPtr display, IntPtr window, out IntPtr root, out IntPtr parent, out IntPtr children, out int count);
+        [DllImport("libX11.so.6")] private static extern int XGetWindowProperty(IntPtr display, IntPtr window, IntPtr property, IntPtr offset, IntPtr length, bool delete,
+            IntPtr type, out IntPtr actualType, out int format, out IntPtr items, out IntPtr bytesAfter, out IntPtr data);
 
         [Fact]
         public void Without_a_staff_id_it_shows_the_login_message_and_no_menu()
         {
-            string[] windows = Start("", "\"ProcessDirective\"");
+            string[] windows = Start("", "ProcessDirective");
 
-            Assert.Contains(windows, w => w.Contains("\"ProcessDirective\""));
+            Assert.Contains("ProcessDirective", windows);
             Assert.DoesNotContain(windows, w => w.Contains("[Rev "));
         }
 

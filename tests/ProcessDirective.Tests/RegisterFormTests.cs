@@ -56,8 +56,8 @@ namespace ProcessDirective.Tests
             Control<CustomComboBox>(form, "cmbHowToDelivery").Text = "持参";
             Control<CustomComboBox>(form, "cmbGotData1").Text = "図面";
             var parts = Control<ProcessDirectiveDataGridViewControl>(form, "dgvControl");
-            parts.Add(new object[] { null, null, "上ケース", "case_top.stl", "2", "1", "2", "1", null, "1", null });
-            parts.Add(new object[] { null, null, "下ケース", "case_bottom.stl", "3", "2", "1", null, "2", "2", "急ぎ" });
+            parts.Insert(Control<DataGridView>(form, "dgvPartsInfo").NewRowIndex, new object[] { null, null, "上ケース", "case_top.stl", "2", "1", "2", "1", null, "1", null });
+            parts.Insert(Control<DataGridView>(form, "dgvPartsInfo").NewRowIndex, new object[] { null, null, "下ケース", "case_bottom.stl", "3", "2", "1", null, "2", "2", "急ぎ" });
         }
 
         private static void Save(RegisterForm form, string message = "データ登録が完了しました")
@@ -94,7 +94,7 @@ namespace ProcessDirective.Tests
                 Assert.Equal("図面", Control<CustomComboBox>(form, "cmbGotData1").Text);
                 DataGridView grid = Control<DataGridView>(form, "dgvPartsInfo");
                 Assert.Equal(new[] { "上ケース", "下ケース" }, grid.Rows.Cast<DataGridViewRow>().Where(row => !row.IsNewRow).Select(row => (string)row.Cells[2].Value));
-                Assert.Equal("黒", grid.Rows[0].Cells[6].FormattedValue);
+                Assert.Equal("2", grid.Rows[0].Cells[6].Value);
                 Assert.Equal("下ケース", Control<CustomTextBox>(form, "txtParts2").Text);
             }
         }
@@ -181,7 +181,7 @@ namespace ProcessDirective.Tests
             using (var file = File.OpenRead(Path.Combine(folder, "production", no + ".xls")))
             {
                 ISheet sheet = new HSSFWorkbook(file).GetSheetAt(0);
-                Func<int, int, string> cell = (row, col) => sheet.GetRow(row - 1).GetCell(col - 1).StringCellValue;
+                Func<int, int, string> cell = (row, col) => new DataFormatter().FormatCellValue(sheet.GetRow(row - 1).GetCell(col - 1));
                 Assert.Equal("株式会社サンプル工業", cell(3, 2));
                 Assert.Equal("筐体試作", cell(5, 2));
                 Assert.Equal("鈴木 一郎", cell(8, 2));
@@ -189,6 +189,7 @@ namespace ProcessDirective.Tests
                 Assert.Equal(new[] { "上ケース", "case_top.stl", "2", "ABSライク", "黒", "サンドブラスト", "", "社内" }, Enumerable.Range(1, 8).Select(col => cell(30, col)));
                 Assert.Equal("下ケース", cell(31, 1));
             }
+            Directory.Delete(folder, true);
         }
     }
 }

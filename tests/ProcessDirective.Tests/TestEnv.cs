@@ -102,7 +102,7 @@ namespace ProcessDirective.Tests
     /// <summary>
     /// Answers the message boxes and dialogs the code opens while it is alive: a WinForms timer on the test's thread
     /// (it ticks inside the dialog's own loop) records each message box's text and closes it with the given answer;
-    /// onDialog gets any other modal form.
+    /// onDialog gets any other modal form (once).
     /// </summary>
     internal sealed class Dialogs : IDisposable
     {
@@ -123,7 +123,8 @@ namespace ProcessDirective.Tests
                     }
                     else if (onDialog != null && seen.Add(form))
                     {
-                        onDialog(form);
+                        // run after this tick, so the timer can answer the message boxes the dialog opens
+                        form.BeginInvoke(onDialog, form);
                     }
                 }
             };
