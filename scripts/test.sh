@@ -10,4 +10,10 @@ if [ -z "${DISPLAY:-}" ]; then
   sleep 1
 fi
 dotnet build PaymentSuite.slnx -nologo -v q
-dotnet test PaymentSuite.slnx --no-build -nologo -m:1
+status=0
+dotnet test PaymentSuite.slnx --no-build -nologo -m:1 | tee /tmp/test-output.$$ || status=$?
+# One closing line for all test assemblies.
+grep -E '^(Passed|Failed)!' /tmp/test-output.$$ | sed -E 's/.*Failed: +([0-9]+), Passed: +([0-9]+).*/\2 \1/' |
+  awk '{p+=$1; f+=$2} END {printf "tests: %d passed, %d failed\n", p, f}'
+rm -f /tmp/test-output.$$
+exit $status
