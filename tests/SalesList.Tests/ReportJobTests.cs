@@ -24,7 +24,7 @@ namespace SalesList.Tests
         {
             TestSupport.InitGlobals();
             Directory.CreateDirectory(dir);
-            Sql("DELETE FROM 入金情報テーブル WHERE 請求先no IN (9701, 9702, 9703) OR 入金日 BETWEEN '2032-03-01' AND '2032-03-31';" +
+            TestSupport.Sql("DELETE FROM 入金情報テーブル WHERE 請求先no IN (9701, 9702, 9703) OR 入金日 BETWEEN '2032-03-01' AND '2032-03-31';" +
                 " DELETE FROM 売上明細テーブル WHERE 伝票番号 IN (970201, 970202, 970301); DELETE FROM 売上管理テーブル WHERE 伝票番号 IN (970201, 970202, 970301);" +
                 " INSERT INTO 請求先マスター (請求先no, 請求先名) VALUES (9701, 'C入金先'), (9702, 'C売掛先'), (9703, 'C突合せ先') ON CONFLICT DO NOTHING;" +
                 // the month's old payment and one of the next month
@@ -34,18 +34,6 @@ namespace SalesList.Tests
         public void Dispose()
         {
             Directory.Delete(dir, true);
-        }
-
-        static DataTable Sql(string sql)
-        {
-            var p = Globals.InitParam.Postgres;
-            using (var con = new NpgsqlConnection(string.Format("Server={0};Port={1};User Id={2};Password={3};Database={4}", p.IpAddress, p.Port, p.UserName, p.Password, p.DbName)))
-            using (var adp = new NpgsqlDataAdapter(sql, con))
-            {
-                var table = new DataTable();
-                adp.Fill(table);
-                return table;
-            }
         }
 
         /// <summary>Runs a handler as staff 1: file dialogs get the path, questions Yes, other windows are closed; returns the texts shown.</summary>
@@ -81,7 +69,7 @@ namespace SalesList.Tests
 
         static string[] Payments()
         {
-            return Sql("SELECT 請求先no, 入金日, 入金金額, 登録者, 備考 FROM 入金情報テーブル WHERE 入金日 BETWEEN '2032-03-01' AND '2032-04-30' ORDER BY 入金日")
+            return TestSupport.Sql("SELECT 請求先no, 入金日, 入金金額, 登録者, 備考 FROM 入金情報テーブル WHERE 入金日 BETWEEN '2032-03-01' AND '2032-04-30' ORDER BY 入金日")
                 .Rows.Cast<DataRow>().Select(r => string.Format("{0} {1:yyyy-MM-dd} {2} {3} {4}", r[0], r[1], r[2], r[3], r[4])).ToArray();
         }
 
@@ -116,7 +104,7 @@ namespace SalesList.Tests
         [Fact]
         public void SellTakesResidualWritesInvoicedPaidAndOpenAmountsUpToTheDate()
         {
-            Sql("INSERT INTO 売上管理テーブル (伝票番号, \"顧客ID\", 伝票日付, 請求日, 入金予定日, 請求先no, 通貨フラグ, 登録状態, 送付状態) VALUES" +
+            TestSupport.Sql("INSERT INTO 売上管理テーブル (伝票番号, \"顧客ID\", 伝票日付, 請求日, 入金予定日, 請求先no, 通貨フラグ, 登録状態, 送付状態) VALUES" +
                 " (970201, 1, '2032-05-10', '2032-05-20', '2032-06-30', 9702, 0, 1, 1), (970202, 1, '2032-06-10', '2032-06-20', '2032-07-31', 9702, 0, 1, 1);" +
                 " INSERT INTO 売上明細テーブル (伝票番号, 詳細番号, 品名, 数量, 単価, 税込み単価) VALUES (970201, 1, '部品', 2, 25000, 27500), (970202, 1, '部品', 1, 10000, 11000);" +
                 " INSERT INTO 入金情報テーブル (請求先no, 入金日, 入金金額, 登録者, 備考) VALUES (9702, '2032-05-25', 42000, 1, '振込'), (9702, '2032-06-25', 11000, 1, '振込');");
@@ -138,7 +126,7 @@ namespace SalesList.Tests
         [Fact]
         public void PaymentDiffWritesPlansBesidePaymentsPerBillingParty()
         {
-            Sql("INSERT INTO 売上管理テーブル (伝票番号, \"顧客ID\", 伝票日付, 請求日, 入金予定日, 請求先no, 通貨フラグ, 登録状態, 送付状態) VALUES" +
+            TestSupport.Sql("INSERT INTO 売上管理テーブル (伝票番号, \"顧客ID\", 伝票日付, 請求日, 入金予定日, 請求先no, 通貨フラグ, 登録状態, 送付状態) VALUES" +
                 " (970301, 1, '2032-06-01', '2032-06-10', '2032-06-30', 9703, 0, 1, 1);" +
                 " INSERT INTO 売上明細テーブル (伝票番号, 詳細番号, 品名, 数量, 単価, 税込み単価) VALUES (970301, 1, '部品', 3, 10000, 11000);" +
                 " INSERT INTO 入金情報テーブル (請求先no, 入金日, 入金金額, 登録者, 備考) VALUES (9703, '2032-06-15', 20000, 1, '振込'), (9703, '2032-06-28', 13000, 1, '手形');");

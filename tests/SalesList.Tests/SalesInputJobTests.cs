@@ -21,7 +21,7 @@ namespace SalesList.Tests
         public SalesInputJobTests()
         {
             TestSupport.InitGlobals();
-            Sql("DELETE FROM 業務マスター WHERE 業務id = 5101; DELETE FROM 見積明細テーブル WHERE 見積番号 LIKE 'Q5A-%'; DELETE FROM 見積管理テーブル WHERE 見積番号 LIKE 'Q5A-%';" +
+            TestSupport.Sql("DELETE FROM 業務マスター WHERE 業務id = 5101; DELETE FROM 見積明細テーブル WHERE 見積番号 LIKE 'Q5A-%'; DELETE FROM 見積管理テーブル WHERE 見積番号 LIKE 'Q5A-%';" +
                 " DELETE FROM 顧客請求先組合せマスター WHERE 顧客id = 951; DELETE FROM 顧客マスター WHERE 顧客id = 951; DELETE FROM 請求先マスター WHERE 請求先no = 951;" +
                 // an order with its estimate for customer 1 / billing party 1, and an estimate for customer 2 / billing party 2
                 " INSERT INTO 業務マスター (業務id, 指示書no, 見積書no, 顧客id, 売上連絡用メモ) VALUES (5101, 'S5A01', 'Q5A-01', 1, '月末締め');" +
@@ -32,18 +32,6 @@ namespace SalesList.Tests
                 " INSERT INTO 請求先マスター (請求先no, 請求先名, 郵便番号, 住所1, 税率, 端数処理, 敬称, 締日1, 締日2, 課税方法, 回収予定月数, 回収予定日数, 専用伝票)" +
                 "  VALUES (951, '二回締め商事', '100-0005', '東京都千代田区丸の内1-1', 1, 3, 1, '10', '25', 1, 0, 5, '0');" +
                 " INSERT INTO 顧客マスター (顧客id, 会社名, 得意先コード) VALUES (951, '二回締め商事', '5A951'); INSERT INTO 顧客請求先組合せマスター VALUES (951, 951);");
-        }
-
-        static DataTable Sql(string sql)
-        {
-            var p = Globals.InitParam.Postgres;
-            using (var con = new NpgsqlConnection(string.Format("Server={0};Port={1};User Id={2};Password={3};Database={4}", p.IpAddress, p.Port, p.UserName, p.Password, p.DbName)))
-            using (var adp = new NpgsqlDataAdapter(sql, con))
-            {
-                var table = new DataTable();
-                adp.Fill(table);
-                return table;
-            }
         }
 
         /// <summary>The entry form after its Load, with a window handle as on screen (the grid posts work to it).</summary>
@@ -101,11 +89,11 @@ namespace SalesList.Tests
 
         static int Slip(SalesInputForm form) { return int.Parse(C<TextBox>(form, "tbx_SlipNum").Text); }
 
-        static int SlipCount() { return Convert.ToInt32(Sql("SELECT count(*) FROM 売上管理テーブル").Rows[0][0]); }
+        static int SlipCount() { return Convert.ToInt32(TestSupport.Sql("SELECT count(*) FROM 売上管理テーブル").Rows[0][0]); }
 
         static string[] Lines(int slip, string columns)
         {
-            return Sql("SELECT " + columns + " FROM 売上明細テーブル WHERE 伝票番号 = " + slip + " ORDER BY 詳細番号").Rows.Cast<DataRow>()
+            return TestSupport.Sql("SELECT " + columns + " FROM 売上明細テーブル WHERE 伝票番号 = " + slip + " ORDER BY 詳細番号").Rows.Cast<DataRow>()
                 .Select(r => string.Join("|", r.ItemArray)).ToArray();
         }
 
@@ -133,11 +121,11 @@ namespace SalesList.Tests
                 Assert.Contains("登録が完了しました", Register(form, false));
 
                 int slip = Slip(form);
-                var head = Sql("SELECT 指示書番号, 見積番号, \"顧客ID\", 請求先no, 営業担当者, 課税方法, 伝票発行状態, 登録状態, 入力者 FROM 売上管理テーブル WHERE 伝票番号 = " + slip).Rows[0];
+                var head = TestSupport.Sql("SELECT 指示書番号, 見積番号, \"顧客ID\", 請求先no, 営業担当者, 課税方法, 伝票発行状態, 登録状態, 入力者 FROM 売上管理テーブル WHERE 伝票番号 = " + slip).Rows[0];
                 Assert.Equal("S5A01|Q5A-01|1|1|1|1|0|1|1", string.Join("|", head.ItemArray));
                 Assert.Equal(new[] { "筐体,3Dデータ作成|1|2|1|1000|1100|S5A01", "筐体,光造形|2|1|2|2500|2750|S5A01" },
                     Lines(slip, "品名, 詳細内容, 数量, 単位, 単価, 税込み単価, 指示書no"));
-                var master = Sql("SELECT 業務id, 工程, 数量, \"@\" FROM 売上マスター JOIN 売上詳細マスター USING (売上id) WHERE 伝票番号 = " + slip + " ORDER BY 売上詳細id");
+                var master = TestSupport.Sql("SELECT 業務id, 工程, 数量, \"@\" FROM 売上マスター JOIN 売上詳細マスター USING (売上id) WHERE 伝票番号 = " + slip + " ORDER BY 売上詳細id");
                 Assert.Equal(new[] { "5101|設計|2|1000", "5101|造形|1|2500" }, master.Rows.Cast<DataRow>().Select(r => string.Join("|", r.ItemArray)));
             }
         }
@@ -165,7 +153,7 @@ namespace SalesList.Tests
                 Assert.Equal("筐体,光造形", cell(17, 4));
                 Assert.Equal("￥2，500", cell(17, 50));
                 Assert.Equal("\\ 4，950", cell(34, 59));
-                Assert.Equal(1, Sql("SELECT 伝票発行状態 FROM 売上管理テーブル WHERE 伝票番号 = " + slip).Rows[0][0]);
+                Assert.Equal(1, TestSupport.Sql("SELECT 伝票発行状態 FROM 売上管理テーブル WHERE 伝票番号 = " + slip).Rows[0][0]);
             }
         }
 
@@ -194,7 +182,7 @@ namespace SalesList.Tests
                 Assert.Equal("ケース,その他", cell(16, 4));
                 Assert.Equal("$1，000．00", cell(16, 50));
                 Assert.Equal("$ 1，000．00", cell(34, 59));
-                Assert.Equal("1|3|2", string.Join("|", Sql("SELECT 通貨フラグ, 課税方法, 請求先no FROM 売上管理テーブル WHERE 伝票番号 = " + slip).Rows[0].ItemArray));
+                Assert.Equal("1|3|2", string.Join("|", TestSupport.Sql("SELECT 通貨フラグ, 課税方法, 請求先no FROM 売上管理テーブル WHERE 伝票番号 = " + slip).Rows[0].ItemArray));
             }
         }
 
@@ -316,7 +304,7 @@ namespace SalesList.Tests
 
                 int slip = Slip(form);
                 Assert.Equal(new[] { "Lens|3|1875|12.5" }, Lines(slip, "品名, 数量, 単価, ドル単価"));
-                Assert.Equal("0|150", string.Join("|", Sql("SELECT 通貨フラグ, 為替レート FROM 売上管理テーブル WHERE 伝票番号 = " + slip).Rows[0].ItemArray));
+                Assert.Equal("0|150", string.Join("|", TestSupport.Sql("SELECT 通貨フラグ, 為替レート FROM 売上管理テーブル WHERE 伝票番号 = " + slip).Rows[0].ItemArray));
             }
         }
 
@@ -344,7 +332,7 @@ namespace SalesList.Tests
 
                 int slip = Slip(form);
                 Assert.Equal(new[] { "1|筐体,3Dデータ作成|2|1000", "2|筐体,3Dデータ作成|2|1000" }, Lines(slip, "詳細番号, 品名, 数量, 単価"));
-                Assert.Equal(2, Sql("SELECT 売上詳細id FROM 売上マスター JOIN 売上詳細マスター USING (売上id) WHERE 伝票番号 = " + slip + " GROUP BY 売上詳細id").Rows.Count);
+                Assert.Equal(2, TestSupport.Sql("SELECT 売上詳細id FROM 売上マスター JOIN 売上詳細マスター USING (売上id) WHERE 伝票番号 = " + slip + " GROUP BY 売上詳細id").Rows.Count);
             }
         }
     }

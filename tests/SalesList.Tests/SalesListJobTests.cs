@@ -27,7 +27,7 @@ namespace SalesList.Tests
             Directory.CreateDirectory(dir);
             // the NAS share of Setting.ini, beside the program as its build makes it
             Directory.CreateDirectory(Globals.InitParam.NAS.BillPath);
-            Sql("INSERT INTO 請求先マスター (請求先no, 請求先名, 郵便番号, 住所1, 住所2, 国名, 端数処理, 敬称, 締日1, 課税方法, 回収種別, 専用伝票) VALUES" +
+            TestSupport.Sql("INSERT INTO 請求先マスター (請求先no, 請求先名, 郵便番号, 住所1, 住所2, 国名, 端数処理, 敬称, 締日1, 課税方法, 回収種別, 専用伝票) VALUES" +
                 " (5301, '株式会社B商事', '100-0005', '東京都千代田区丸の内1-1', '', '日本', 2, 1, '31', 1, '振込', '0')," +
                 " (5302, '有限会社B工房', '530-0005', '大阪府大阪市北区1-1', '', '日本', 2, 2, '0', 1, '手形', '0') ON CONFLICT DO NOTHING;" +
                 " INSERT INTO 顧客マスター (顧客id, 会社名, 得意先コード) VALUES (5301, 'B商事 開発部', 'B5301'), (5302, 'B工房', 'B5302') ON CONFLICT DO NOTHING;" +
@@ -37,18 +37,6 @@ namespace SalesList.Tests
         public void Dispose()
         {
             Directory.Delete(dir, true);
-        }
-
-        static DataTable Sql(string sql)
-        {
-            var p = Globals.InitParam.Postgres;
-            using (var con = new NpgsqlConnection(string.Format("Server={0};Port={1};User Id={2};Password={3};Database={4}", p.IpAddress, p.Port, p.UserName, p.Password, p.DbName)))
-            using (var adp = new NpgsqlDataAdapter(sql, con))
-            {
-                var table = new DataTable();
-                adp.Fill(table);
-                return table;
-            }
         }
 
         /// <summary>A confirmed yen slip (税抜, 原価登録, 送付◯) saved with DBAccess as the entry form saves it; lines are (品名, 数量, 単価).</summary>
@@ -144,7 +132,7 @@ namespace SalesList.Tests
 
         static DataTable Invoices(params int[] slips)
         {
-            return Sql("SELECT 請求書番号, 伝票番号, 有効フラグ FROM 請求書管理テーブル WHERE 伝票番号 IN (" + string.Join(",", slips) + ") ORDER BY 請求書番号, 伝票番号");
+            return TestSupport.Sql("SELECT 請求書番号, 伝票番号, 有効フラグ FROM 請求書管理テーブル WHERE 伝票番号 IN (" + string.Join(",", slips) + ") ORDER BY 請求書番号, 伝票番号");
         }
 
         [Fact]
@@ -176,10 +164,10 @@ namespace SalesList.Tests
             int recent = Slip(5301, DateTime.Today.AddDays(-1), DateTime.Today, new object[] { "筐体", 1, 800 });
             int other = Slip(5301, DateTime.Today.AddDays(-2), DateTime.Today, new object[] { "別請求", 1, 700 });
             Slip(5301, DateTime.Today.AddDays(-10), DateTime.Today, new object[] { "旧品", 1, 900 });
-            int invoice = (int)Sql("INSERT INTO 請求書管理テーブル VALUES (nextval('請求書管理テーブル_請求書番号_seq'), " + recent + ", now(), '1') RETURNING 請求書番号").Rows[0][0];
-            Sql("INSERT INTO 請求書管理テーブル VALUES (nextval('請求書管理テーブル_請求書番号_seq'), " + other + ", now(), '1')");
+            int invoice = (int)TestSupport.Sql("INSERT INTO 請求書管理テーブル VALUES (nextval('請求書管理テーブル_請求書番号_seq'), " + recent + ", now(), '1') RETURNING 請求書番号").Rows[0][0];
+            TestSupport.Sql("INSERT INTO 請求書管理テーブル VALUES (nextval('請求書管理テーブル_請求書番号_seq'), " + other + ", now(), '1')");
             // 済 with that invoice number, the last 3 days of 納品書発行日, billing party 5301
-            Sql("DELETE FROM 売上一覧検索パターンテーブル WHERE パターンid = 5301;" +
+            TestSupport.Sql("DELETE FROM 売上一覧検索パターンテーブル WHERE パターンid = 5301;" +
                 " INSERT INTO 売上一覧検索パターンテーブル (パターンid, パターン名称, 見積番号, 請求先, 指示書番号, 請求書番号, 納品書発行状態, 請求書発行, 削除済みを含める, 専用伝票, 通貨," +
                 " 納品書発行日開始加減値, 納品書発行日終了加減値) VALUES (5301, 'B 直近3日', '" + key + "', 5301, '', " + invoice + ", '2', '0', '1', '2', '0', -3, 0)");
             using (var form = Open())
@@ -231,7 +219,7 @@ namespace SalesList.Tests
         {
             int gone = Slip(5301, new DateTime(2026, 9, 1), new DateTime(2026, 9, 30), new object[] { "筐体", 1, 1000 }, new object[] { "蓋", 1, 500 });
             int kept = Slip(5301, new DateTime(2026, 9, 2), new DateTime(2026, 9, 30), new object[] { "筐体", 1, 1000 });
-            Sql("INSERT INTO 請求書管理テーブル VALUES (nextval('請求書管理テーブル_請求書番号_seq'), " + gone + ", now(), '1')");
+            TestSupport.Sql("INSERT INTO 請求書管理テーブル VALUES (nextval('請求書管理テーブル_請求書番号_seq'), " + gone + ", now(), '1')");
             using (var form = Open())
             {
                 Search(form);
@@ -240,10 +228,10 @@ namespace SalesList.Tests
                 List<string> shown = Click(form, "btn_Delete_Click");
 
                 Assert.Contains("選択したデータを削除しますか？", shown);
-                Assert.Equal(0, Sql("SELECT * FROM 売上管理テーブル WHERE 伝票番号 = " + gone).Rows.Count);
-                Assert.Equal(0, Sql("SELECT * FROM 売上明細テーブル WHERE 伝票番号 = " + gone).Rows.Count);
+                Assert.Equal(0, TestSupport.Sql("SELECT * FROM 売上管理テーブル WHERE 伝票番号 = " + gone).Rows.Count);
+                Assert.Equal(0, TestSupport.Sql("SELECT * FROM 売上明細テーブル WHERE 伝票番号 = " + gone).Rows.Count);
                 Assert.Equal(0, Invoices(gone).Rows.Count);
-                Assert.Equal(1, Sql("SELECT * FROM 売上明細テーブル WHERE 伝票番号 = " + kept).Rows.Count);
+                Assert.Equal(1, TestSupport.Sql("SELECT * FROM 売上明細テーブル WHERE 伝票番号 = " + kept).Rows.Count);
                 Assert.Equal(new[] { kept }, C<DataGridView>(form, "grid_A").Rows.Cast<DataGridViewRow>().Select(r => (int)r.Cells["clm_A_SlipNum"].Value));
             }
         }

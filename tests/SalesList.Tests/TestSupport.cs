@@ -80,5 +80,17 @@ namespace SalesList.Tests
             all(dialog).OfType<ComboBox>().Single(c => c.DropDownStyle == ComboBoxStyle.DropDown).Text = path;
             ((Button)dialog.AcceptButton).PerformClick();
         }
+        /// <summary>Runs SQL on the test database outside the program (setup and checks).</summary>
+        internal static System.Data.DataTable Sql(string sql)
+        {
+            var p = Globals.InitParam.Postgres;
+            using (var con = new Npgsql.NpgsqlConnection(string.Format("Server={0};Port={1};User Id={2};Password={3};Database={4}", p.IpAddress, p.Port, p.UserName, p.Password, p.DbName)))
+            using (var adp = new Npgsql.NpgsqlDataAdapter(sql, con))
+            {
+                var table = new System.Data.DataTable();
+                adp.Fill(table);
+                return table;
+            }
+        }
     }
 }
