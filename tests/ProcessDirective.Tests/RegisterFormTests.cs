@@ -19,17 +19,6 @@ namespace ProcessDirective.Tests
             TestEnv.Start();
         }
 
-        private static RegisterForm Open()
-        {
-            var form = new RegisterForm();
-            using (var dialogs = new Dialogs())
-            {
-                TestEnv.Handler(form, "RegisterForm_Load");
-                Assert.Empty(dialogs.Messages);
-            }
-            return form;
-        }
-
         private static T Control<T>(RegisterForm form, string name)
         {
             return TestEnv.Get<T>(form, name);
@@ -73,7 +62,7 @@ namespace ProcessDirective.Tests
         public void A_new_instruction_with_two_parts_is_saved_and_read_back()
         {
             string no = TestEnv.NewNo();
-            using (var form = Open())
+            using (var form = TestEnv.OpenRegisterForm())
             {
                 Fill(form, no);
                 Save(form);
@@ -82,7 +71,7 @@ namespace ProcessDirective.Tests
             Assert.Equal("筐体試作", TestEnv.Scalar("SELECT jobname FROM 業務マスター WHERE 指示書no = @p0 AND 顧客id = 1 AND 担当者id = 1 AND 社員id = 1 AND 入手資料id1 = '2'", no));
             Assert.Equal("下ケース", TestEnv.Scalar("SELECT d.部品名称 FROM 業務詳細マスター d JOIN 業務マスター w USING (業務id) WHERE w.指示書no = @p0 AND d.業務詳細id = 2 AND d.個数 = 3 AND d.手配先id = '2'", no));
 
-            using (var form = Open())
+            using (var form = TestEnv.OpenRegisterForm())
             {
                 Control<TextBox>(form, "txtDrctvNo").Text = no;
                 TestEnv.Handler(form, "btnDirectiveNoSrch_Click");
@@ -103,7 +92,7 @@ namespace ProcessDirective.Tests
         public void An_instruction_looked_up_changed_and_saved_again_is_replaced_not_doubled()
         {
             string no = TestEnv.NewNo();
-            using (var form = Open())
+            using (var form = TestEnv.OpenRegisterForm())
             {
                 Fill(form, no);
                 Save(form);
@@ -111,7 +100,7 @@ namespace ProcessDirective.Tests
             int id = (int)TestEnv.Scalar("SELECT 業務id FROM 業務マスター WHERE 指示書no = @p0", no);
             TestEnv.Scalar("UPDATE 業務マスター SET 作業終了日 = CURRENT_DATE WHERE 業務id = @p0", id);
 
-            using (var form = Open())
+            using (var form = TestEnv.OpenRegisterForm())
             {
                 Control<TextBox>(form, "txtDrctvNo").Text = no;
                 TestEnv.Handler(form, "btnDirectiveNoSrch_Click");
@@ -128,7 +117,7 @@ namespace ProcessDirective.Tests
         public void A_new_customer_name_creates_its_master_rows()
         {
             string no = TestEnv.NewNo(), client = "新規顧客" + no;
-            using (var form = Open())
+            using (var form = TestEnv.OpenRegisterForm())
             {
                 Control<TextBox>(form, "txtDrctvNo").Text = no;
                 Control<CustomComboBox>(form, "cmbClient").Text = client;
@@ -151,7 +140,7 @@ namespace ProcessDirective.Tests
         public void An_empty_job_name_is_refused_with_its_message_and_nothing_is_saved()
         {
             string no = TestEnv.NewNo();
-            using (var form = Open())
+            using (var form = TestEnv.OpenRegisterForm())
             {
                 Fill(form, no);
                 Control<TextBox>(form, "txtJobName").Text = "";
@@ -167,7 +156,7 @@ namespace ProcessDirective.Tests
             string no = TestEnv.NewNo();
             string folder = Path.Combine(Path.GetTempPath(), no);
             Directory.CreateDirectory(Path.Combine(folder, "production"));
-            using (var form = Open())
+            using (var form = TestEnv.OpenRegisterForm())
             {
                 Fill(form, no);
                 Control<TextBox>(form, "txtDataFolder").Text = folder;

@@ -17,18 +17,6 @@ namespace ProcessDirective.Tests
             TestEnv.Start();
         }
 
-        /// <summary>A RegisterForm after its own Load (combo boxes filled from the masters).</summary>
-        private static RegisterForm Open()
-        {
-            var form = new RegisterForm();
-            using (var dialogs = new Dialogs())
-            {
-                TestEnv.Handler(form, "RegisterForm_Load");
-                Assert.Empty(dialogs.Messages);
-            }
-            return form;
-        }
-
         [Fact]
         public void The_memo_window_refuses_text_outside_Shift_JIS_and_hands_back_the_memo()
         {
@@ -60,7 +48,7 @@ namespace ProcessDirective.Tests
         [Fact]
         public void The_extra_number_window_refuses_text_outside_Shift_JIS_and_hands_back_the_numbers()
         {
-            using (var form = Open())
+            using (var form = TestEnv.OpenRegisterForm())
             {
                 TestEnv.Get<CustomComboBox>(form, "cmbClient").SelectedIndex = 0;
                 Action<Form> answer = dialog =>
@@ -107,7 +95,7 @@ namespace ProcessDirective.Tests
             TestEnv.Scalar("INSERT INTO 見積明細テーブル (見積番号, グループ番号, シーケンス番号, 品名, 詳細, 数量, 単位, 単価) VALUES " +
                 "(@p0, 1, 1, '光造形', 2, 2, 1, 15000), (@p0, 1, 2, '塗装', 14, 3, 1, 2000)", no);
 
-            using (var form = Open())
+            using (var form = TestEnv.OpenRegisterForm())
             using (var dialogs = new Dialogs())
             {
                 TestEnv.Call(form, "getQuoteDataForQuoteNum", no);

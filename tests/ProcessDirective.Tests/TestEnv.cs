@@ -91,6 +91,18 @@ namespace ProcessDirective.Tests
             Call(target, name, null, EventArgs.Empty);
         }
 
+        /// <summary>A RegisterForm after its own Load (combo boxes filled from the masters), with no message shown.</summary>
+        public static RegisterForm OpenRegisterForm()
+        {
+            var form = new RegisterForm();
+            using (var dialogs = new Dialogs())
+            {
+                Handler(form, "RegisterForm_Load");
+                Xunit.Assert.Empty(dialogs.Messages);
+            }
+            return form;
+        }
+
         /// <summary>A DataGridViewCellValidatingEventArgs (its constructor is internal).</summary>
         public static DataGridViewCellValidatingEventArgs Validating(int column, int row, object value)
         {
