@@ -46,6 +46,8 @@ namespace ProcessDirective
             this.target.CellValidating += new DataGridViewCellValidatingEventHandler(target_CellValidating);
             this.target.EditingControlShowing += new DataGridViewEditingControlShowingEventHandler(target_EditingControlShowing);
             this.target.RowsAdded += new DataGridViewRowsAddedEventHandler(target_RowsAdded);
+            this.target.UserAddedRow += new DataGridViewRowEventHandler(target_UserAddedRow);
+            this.target.CellFormatting += new DataGridViewCellFormattingEventHandler(target_CellFormatting);
 
 			// KeyDown is hooked only when requested; the handler does nothing, so either choice
 			// behaves the same.
@@ -355,6 +357,18 @@ namespace ProcessDirective
                     case 8:
                     case 9:
                         DataGridView g = (DataGridView)sender;
+                        // Mono は編集の確定で表示名をそのまま値にする(DisplayMember から ValueMember に戻さない)ので、
+                        // マスターの名称はそのIDに戻す(.NET ではここに来る値は既にID)
+                        DataGridViewComboBoxCell comboCell = (DataGridViewComboBoxCell)g.Rows[e.RowIndex].Cells[e.ColumnIndex];
+                        DataTable list = comboCell.DataSource as DataTable;
+                        if (list != null && comboCell.Value is string && !list.Rows.Cast<DataRow>().Any(row => row[0].Equals(comboCell.Value)))
+                        {
+                            DataRow named = list.Rows.Cast<DataRow>().FirstOrDefault(row => row[1].Equals(comboCell.Value));
+                            if (named != null)
+                            {
+                                comboCell.Value = named[0];
+                            }
+                        }
                         break;
 
                     case 3:
@@ -395,6 +409,34 @@ namespace ProcessDirective
                 MessageBoxButtons.OK,
                 MessageBoxIcon.Hand,
                 MessageBoxDefaultButton.Button1);
+            }
+        }
+
+        /// <summary>
+        /// 入力行で入力が始まったとき(Mono は新しい入力行に RowsAdded を起こさず UserAddedRow だけを起こすので、
+        /// リストの無い入力行にはここで設定する。.NET では RowsAdded で設定済み)
+        /// </summary>
+        private void target_UserAddedRow(object sender, DataGridViewRowEventArgs e)
+        {
+            if (((DataGridViewComboBoxCell)this.target.Rows[e.Row.Index].Cells[5]).DataSource == null)
+            {
+                this.SetDataTable(e.Row.Index);
+            }
+        }
+
+        /// <summary>
+        /// セルの表示(Mono のコンボボックスセルは DisplayMember で表示しないので、マスターのIDはその名称で表示する。
+        /// .NET でも表示は同じ)
+        /// </summary>
+        private void target_CellFormatting(object sender, DataGridViewCellFormattingEventArgs e)
+        {
+            DataGridViewComboBoxCell comboCell = e.RowIndex < 0 || e.ColumnIndex < 0 ? null : this.target.Rows[e.RowIndex].Cells[e.ColumnIndex] as DataGridViewComboBoxCell;
+            DataTable list = comboCell == null ? null : comboCell.DataSource as DataTable;
+            DataRow named = list == null || e.Value == null ? null : list.Rows.Cast<DataRow>().FirstOrDefault(row => row[0].Equals(e.Value));
+            if (named != null)
+            {
+                e.Value = named[1];
+                e.FormattingApplied = true;
             }
         }
 

@@ -1,6 +1,7 @@
 using System;
 using System.IO;
 using System.Linq;
+using System.Reflection;
 using System.Windows.Forms;
 using CommonControlsLib.Controls;
 using NPOI.HSSF.UserModel;
@@ -10,7 +11,8 @@ using Xunit;
 namespace ProcessDirective.Tests
 {
     /// <summary>
-    /// 作業指示書登録 (RegisterForm) through its own handlers: save, look up, save again, new customer, the required-field check, Excel.
+    /// 作業指示書登録 (RegisterForm) through its own handlers: save, look up, save again, new customer, the required-field check, Excel,
+    /// and the parts grid as the user edits it on the screen (Mono's DataGridView).
     /// </summary>
     public class RegisterFormTests
     {
@@ -56,6 +58,90 @@ namespace ProcessDirective.Tests
                 TestEnv.Handler(form, "btnRegist_Click");
                 Assert.Equal(new[] { message }, dialogs.Messages);
             }
+        }
+
+        /// <summary>Puts text in a cell of the shown parts grid as the user does: edit begun, text in the editing control, edit ended.</summary>
+        private static void Type(DataGridView grid, int row, int column, string text)
+        {
+            grid.CurrentCell = grid.Rows[row].Cells[column];
+            grid.BeginEdit(true);
+            grid.EditingControl.Text = text;
+            grid.EndEdit();
+            Application.DoEvents();
+        }
+
+        [Fact]
+        public void Every_row_typed_into_and_the_row_left_after_clearing_carry_the_master_lists()
+        {
+            using (var form = TestEnv.OpenRegisterForm(true))
+            using (var dialogs = new Dialogs())
+            {
+                DataGridView grid = Control<DataGridView>(form, "dgvPartsInfo");
+                Type(grid, grid.NewRowIndex, 2, "上ケース");
+                Type(grid, grid.NewRowIndex, 2, "下ケース");
+                Type(grid, 1, 6, "黒");
+
+                Assert.Equal(3, grid.Rows.Count);
+                Assert.All(grid.Rows.Cast<DataGridViewRow>(), row => Assert.All(Enumerable.Range(5, 5), col => Assert.NotNull(((DataGridViewComboBoxCell)row.Cells[col]).DataSource)));
+                TestEnv.Handler(form, "btnClear_Click");
+                Assert.NotNull(((DataGridViewComboBoxCell)grid.Rows[0].Cells[9]).DataSource);
+                Assert.Empty(dialogs.Messages);
+            }
+        }
+
+        [Fact]
+        public void Names_chosen_in_the_master_columns_are_kept_and_saved_as_their_ids_and_shown_as_names()
+        {
+            string no = TestEnv.NewNo();
+            using (var form = TestEnv.OpenRegisterForm(true))
+            {
+                Fill(form, no);
+                DataGridView grid = Control<DataGridView>(form, "dgvPartsInfo");
+                string[] names = { "ウレタン A90", "ナチュラル", "磨き", "艶消し", "協力会社A" };
+                for (int col = 5; col <= 9; col++)
+                {
+                    Type(grid, 0, col, names[col - 5]);
+                }
+
+                Assert.Equal(new object[] { "2", "1", "2", "1", "2" }, Enumerable.Range(5, 5).Select(col => grid.Rows[0].Cells[col].Value));
+                Assert.Equal(names, Enumerable.Range(5, 5).Select(col => grid.Rows[0].Cells[col].FormattedValue));
+                Save(form);
+            }
+
+            Assert.Equal("2,1,2,1,2", TestEnv.Scalar("SELECT concat_ws(',', d.\"材質/硬度id\", d.色id, d.表面処理id, d.塗装仕様id, d.手配先id) FROM 業務詳細マスター d JOIN 業務マスター w USING (業務id) WHERE w.指示書no = @p0 AND d.業務詳細id = 1", no));
+        }
+
+        [Fact]
+        public void Deleting_the_first_part_with_the_Delete_key_moves_the_second_part_and_its_image_up()
+        {
+            string no = TestEnv.NewNo();
+            string[] images = { Path.Combine(Path.GetTempPath(), no + "a.png"), Path.Combine(Path.GetTempPath(), no + "b.png") };
+            foreach (string image in images)
+            {
+                using (var bitmap = new System.Drawing.Bitmap(4, 4)) bitmap.Save(image);
+            }
+            using (var form = TestEnv.OpenRegisterForm(true))
+            {
+                Fill(form, no);
+                TestEnv.Call(form, "setPicture", 0, images[0]);
+                TestEnv.Call(form, "setPicture", 1, images[1]);
+                DataGridView grid = Control<DataGridView>(form, "dgvPartsInfo");
+                grid.CurrentCell = grid.Rows[1].Cells[2];
+                grid.ClearSelection();
+                grid.Rows[0].Selected = true;
+                typeof(Control).GetMethod("OnKeyDown", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(grid, new object[] { new KeyEventArgs(Keys.Delete) });
+                Application.DoEvents();
+
+                Assert.Equal("下ケース", grid.Rows[0].Cells[2].Value);
+                Assert.Equal(1, grid.Rows[0].Cells[1].Value);
+                Assert.Equal("下ケース", Control<CustomTextBox>(form, "txtParts1").Text);
+                Assert.Equal(images[1], Control<CustomLabel>(form, "lblinvisible1").Text);
+                Assert.NotNull(Control<PictureBox>(form, "pictureBox1").Image);
+                Assert.Null(Control<PictureBox>(form, "pictureBox2").Image);
+                Save(form);
+            }
+
+            Assert.Equal("下ケース|" + images[1], TestEnv.Scalar("SELECT string_agg(d.部品名称 || '|' || d.画像ファイルパス, ',') FROM 業務詳細マスター d JOIN 業務マスター w USING (業務id) WHERE w.指示書no = @p0", no));
         }
 
         [Fact]

@@ -91,13 +91,20 @@ namespace ProcessDirective.Tests
             Call(target, name, null, EventArgs.Empty);
         }
 
-        /// <summary>A RegisterForm after its own Load (combo boxes filled from the masters), with no message shown.</summary>
-        public static RegisterForm OpenRegisterForm()
+        /// <summary>A RegisterForm after its own Load (combo boxes filled from the masters), with no message shown; shown on the screen when asked.</summary>
+        public static RegisterForm OpenRegisterForm(bool shown = false)
         {
             var form = new RegisterForm();
             using (var dialogs = new Dialogs())
             {
-                Handler(form, "RegisterForm_Load");
+                if (shown)
+                {
+                    form.Show();
+                }
+                else
+                {
+                    Handler(form, "RegisterForm_Load");
+                }
                 Xunit.Assert.Empty(dialogs.Messages);
             }
             return form;

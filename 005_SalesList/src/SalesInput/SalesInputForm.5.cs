@@ -852,8 +852,8 @@ namespace SalesInput
                     this.ProcessTabKey(true);
                 }
                 // Mono deletes the selected rows on Delete without raising UserDeletingRow, so their
-                // lines leave the list here first, from the last row up.
-                if (e.KeyCode == Keys.Delete && ActiveControl == grid && !grid.IsCurrentCellInEditMode)
+                // lines leave the list here first, from the last row up (.NET raises it itself).
+                if (Type.GetType("Mono.Runtime") != null && e.KeyCode == Keys.Delete && ActiveControl == grid && !grid.IsCurrentCellInEditMode)
                 {
                     for (int i = grid.Rows.Count - 1; i >= 0; i--)
                     {
