@@ -4,6 +4,8 @@ set -euo pipefail
 cd "$(dirname "$0")/.."
 export MONO_IOMAP=all
 bash scripts/db.sh --reset
+# the tests' NAS folders hold files named by the database's numbers (invoice numbers), so they start anew with it
+rm -rf tests/*/bin/Debug/net48/nas
 if [ -z "${DISPLAY:-}" ]; then
   Xvfb :99 -screen 0 1280x1024x24 >/dev/null 2>&1 &
   export DISPLAY=:99

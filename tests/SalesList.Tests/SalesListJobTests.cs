@@ -349,7 +349,7 @@ namespace SalesList.Tests
 
                 Click(form, "btn_ListPrint_Click", path);
 
-                var rows = Enumerable.Range(10, 3).Select(r => Cell(path, 1, r, 3) + "|" + Cell(path, 1, r, 5)).OrderBy(t => t).ToArray();
+                var rows = Enumerable.Range(10, 3).Select(r => Cell(path, 1, r, 3) + "|" + Cell(path, 1, r, 5)).OrderBy(t => t, StringComparer.Ordinal).ToArray();
                 Assert.Equal(new[] { "|", "有限会社B工房|" + 200.ToString("C0", CommonProcessLib.CommonConstantClass.EnCultureInfo),
                     "株式会社B商事|" + 3500.ToString("C0", CommonProcessLib.CommonConstantClass.EnCultureInfo) }, rows);
             }

@@ -48,7 +48,7 @@ namespace SalesList.Tests
             catch (TargetInvocationException e) { throw e.InnerException; }
         }
 
-        /// <summary>Runs the action while a timer in its modal loops looks at each window it opens once it is shown, then closes it; returns the texts those windows held.</summary>
+        /// <summary>Runs the action while a timer in its modal loops looks at each window it opens, then closes it; returns the texts those windows held.</summary>
         public static List<string> Answering(Action action, Action<Form> look = null)
         {
             var texts = new List<string>();
@@ -57,7 +57,7 @@ namespace SalesList.Tests
             {
                 timer.Tick += (s, e) =>
                 {
-                    foreach (Form f in Application.OpenForms.Cast<Form>().Where(f => !known.Contains(f) && f.Visible).ToList())
+                    foreach (Form f in Application.OpenForms.Cast<Form>().Where(f => !known.Contains(f)).ToList())
                     {
                         texts.AddRange(f.GetType().GetFields(BindingFlags.Instance | BindingFlags.NonPublic)
                             .Where(fi => fi.FieldType == typeof(string)).Select(fi => (string)fi.GetValue(f)).Where(t => !string.IsNullOrEmpty(t)));
