@@ -140,6 +140,20 @@ namespace ProcessDirective
                     comboBox.MaxLength = 30;
                     comboBox.DropDownStyle = ComboBoxStyle.DropDown;
                 }
+
+                // Mono の編集用コンボボックスはセルの値を選ばない(リストの先頭のまま)ので、マスターの列ではセルの値を選ぶ(.NET では選択済み)
+                if (dataGridView.CurrentCell.ColumnIndex >= 5 && dataGridView.CurrentCell.ColumnIndex <= 9)
+                {
+                    ComboBox masterComboBox = (ComboBox)e.Control;
+                    if (dataGridView.CurrentCell.Value == null)
+                    {
+                        masterComboBox.SelectedIndex = -1;
+                    }
+                    else
+                    {
+                        masterComboBox.SelectedValue = dataGridView.CurrentCell.Value;
+                    }
+                }
             }
         }
 
@@ -357,8 +371,8 @@ namespace ProcessDirective
                     case 8:
                     case 9:
                         DataGridView g = (DataGridView)sender;
-                        // Mono は編集の確定で表示名をそのまま値にする(DisplayMember から ValueMember に戻さない)ので、
-                        // マスターの名称はそのIDに戻す(.NET ではここに来る値は既にID)
+                        // Mono は編集の確定で表示名(選ばなければ "")をそのまま値にする(DisplayMember から ValueMember に戻さない)ので、
+                        // マスターの名称はそのIDに、"" は未選択に戻す(.NET ではここに来る値は既にIDか空)
                         DataGridViewComboBoxCell comboCell = (DataGridViewComboBoxCell)g.Rows[e.RowIndex].Cells[e.ColumnIndex];
                         DataTable list = comboCell.DataSource as DataTable;
                         if (list != null && comboCell.Value is string && !list.Rows.Cast<DataRow>().Any(row => row[0].Equals(comboCell.Value)))
@@ -367,6 +381,10 @@ namespace ProcessDirective
                             if (named != null)
                             {
                                 comboCell.Value = named[0];
+                            }
+                            else if (comboCell.Value.Equals(string.Empty))
+                            {
+                                comboCell.Value = null;
                             }
                         }
                         break;
@@ -421,6 +439,12 @@ namespace ProcessDirective
             if (((DataGridViewComboBoxCell)this.target.Rows[e.Row.Index].Cells[5]).DataSource == null)
             {
                 this.SetDataTable(e.Row.Index);
+            }
+            // Mono は入力行で始めた部品を確定すると、その行に選んだマスターの名称を CellValueChanged なしで書き込むので、
+            // 確定した前の行の名称もIDに戻す(.NET では前の行の値は既にID)
+            for (int col = 5; e.Row.Index > 0 && col <= 9; col++)
+            {
+                target_CellValueChanged(sender, new DataGridViewCellEventArgs(col, e.Row.Index - 1));
             }
         }
 

@@ -60,12 +60,12 @@ namespace ProcessDirective.Tests
             }
         }
 
-        /// <summary>Puts text in a cell of the shown parts grid as the user does: edit begun, text in the editing control, edit ended.</summary>
+        /// <summary>Puts text in a cell of the shown parts grid as the user does: edit begun, text in the editing control (none: left as shown), edit ended.</summary>
         private static void Type(DataGridView grid, int row, int column, string text)
         {
             grid.CurrentCell = grid.Rows[row].Cells[column];
             grid.BeginEdit(true);
-            grid.EditingControl.Text = text;
+            if (text != null) grid.EditingControl.Text = text;
             grid.EndEdit();
             Application.DoEvents();
         }
@@ -109,6 +109,41 @@ namespace ProcessDirective.Tests
             }
 
             Assert.Equal("2,1,2,1,2", TestEnv.Scalar("SELECT concat_ws(',', d.\"材質/硬度id\", d.色id, d.表面処理id, d.塗装仕様id, d.手配先id) FROM 業務詳細マスター d JOIN 業務マスター w USING (業務id) WHERE w.指示書no = @p0 AND d.業務詳細id = 1", no));
+        }
+
+        [Fact]
+        public void A_part_begun_by_choosing_in_a_master_column_is_saved_with_the_masters_id()
+        {
+            string no = TestEnv.NewNo();
+            using (var form = TestEnv.OpenRegisterForm(true))
+            {
+                Fill(form, no);
+                DataGridView grid = Control<DataGridView>(form, "dgvPartsInfo");
+                Type(grid, grid.NewRowIndex, 5, "ウレタン A90");
+                Type(grid, 2, 2, "蓋");
+
+                Assert.Equal("2", grid.Rows[2].Cells[5].Value);
+                Save(form);
+            }
+
+            Assert.Equal("蓋|2", TestEnv.Scalar("SELECT d.部品名称 || '|' || d.\"材質/硬度id\" FROM 業務詳細マスター d JOIN 業務マスター w USING (業務id) WHERE w.指示書no = @p0 AND d.業務詳細id = 3", no));
+        }
+
+        [Fact]
+        public void Opening_a_master_cell_and_leaving_it_without_a_choice_keeps_its_value()
+        {
+            using (var form = TestEnv.OpenRegisterForm(true))
+            using (var dialogs = new Dialogs())
+            {
+                Fill(form, TestEnv.NewNo());
+                DataGridView grid = Control<DataGridView>(form, "dgvPartsInfo");
+                Type(grid, 1, 8, null);
+                Type(grid, 0, 8, null);
+                Type(grid, 0, 6, null);
+
+                Assert.Equal(new object[] { "2", null, "2" }, new[] { grid.Rows[1].Cells[8], grid.Rows[0].Cells[8], grid.Rows[0].Cells[6] }.Select(cell => cell.Value));
+                Assert.Empty(dialogs.Messages);
+            }
         }
 
         [Fact]

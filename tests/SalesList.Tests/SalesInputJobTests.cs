@@ -57,7 +57,7 @@ namespace SalesList.Tests
             Assert.Empty(Click(form, handler));
         }
 
-        /// <summary>Types text into a grid cell as the user does: begin edit, type, end edit.</summary>
+        /// <summary>Types text into a grid cell as the user does: begin edit, type (in a list: the entry of that name chosen, none: left as shown), end edit.</summary>
         static void Type(SalesInputForm form, int row, string column, string text)
         {
             var grid = C<DataGridView>(form, "grid");
@@ -65,7 +65,9 @@ namespace SalesList.Tests
             {
                 grid.CurrentCell = grid[column, row];
                 grid.BeginEdit(true);
-                grid.EditingControl.Text = text;
+                var list = grid.EditingControl as ComboBox;
+                if (list == null) grid.EditingControl.Text = text;
+                else if (text != null) list.SelectedIndex = list.FindStringExact(text);
                 grid.EndEdit();
                 Application.DoEvents();
             }));
@@ -138,6 +140,8 @@ namespace SalesList.Tests
             {
                 TakeIn(form, "lbx_InstructionsNumber", "btn_InstructionsNumber_Click", "S5A01");
                 C<RadioButton>(form, "rdb_Confirm").Checked = true;
+                var grid = C<DataGridView>(form, "grid");
+                Assert.Equal("設計 個 光造形 式", string.Join(" ", grid["clm_Detail", 0].FormattedValue, grid["clm_Unit", 0].FormattedValue, grid["clm_Detail", 1].FormattedValue, grid["clm_Unit", 1].FormattedValue));
 
                 Assert.Contains("納品書を出力しますか？", Register(form, true));
 
@@ -151,6 +155,7 @@ namespace SalesList.Tests
                 Assert.Equal("株式会社サンプル工業 御中", cell(5, 4));
                 Assert.Equal(slip.ToString(), cell(5, 61));
                 Assert.Equal("筐体,光造形", cell(17, 4));
+                Assert.Equal("式", cell(17, 37));
                 Assert.Equal("￥2，500", cell(17, 50));
                 Assert.Equal("\\ 4，950", cell(34, 59));
                 Assert.Equal(1, TestSupport.Sql("SELECT 伝票発行状態 FROM 売上管理テーブル WHERE 伝票番号 = " + slip).Rows[0][0]);
@@ -183,6 +188,46 @@ namespace SalesList.Tests
                 Assert.Equal("$1，000．00", cell(16, 50));
                 Assert.Equal("$ 1，000．00", cell(34, 59));
                 Assert.Equal("1|3|2", string.Join("|", TestSupport.Sql("SELECT 通貨フラグ, 課税方法, 請求先no FROM 売上管理テーブル WHERE 伝票番号 = " + slip).Rows[0].ItemArray));
+            }
+        }
+
+        [Fact]
+        public void DetailAndUnitChosenInTheFirstAndSecondTypedLineAreSavedAsTheirIds()
+        {
+            using (var form = Open())
+            {
+                C<TextBox>(form, "tbx_CustomerCode").Text = "1001";
+                Assert.Empty(Click(form, "tbx_CustomerCode_Validating", new CancelEventArgs()));
+                Choose(form, "cmb_Sales", "1");
+                C<RadioButton>(form, "rbt_Real").Checked = true;
+                string[] columns = { "clm_Detail", "clm_InstructionsNumber", "clm_ModelName", "clm_Quantity", "clm_Unit", "clm_UnitPrice" };
+                string[][] lines = { new[] { "設計", "S5A01", "図面", "1", "式", "1000" }, new[] { "光造形", "S5A01", "筐体", "2", "台", "2500" } };
+                for (int row = 0; row < 2; row++)
+                {
+                    for (int col = 0; col < columns.Length; col++) Type(form, row, columns[col], lines[row][col]);
+                }
+
+                Assert.Contains("登録が完了しました", Register(form, false));
+                Assert.Equal(new[] { "1|2", "2|3" }, Lines(Slip(form), "詳細内容, 単位"));
+            }
+        }
+
+        [Fact]
+        public void OpeningAUnitListWithoutChoosingKeepsTheValueAndALineWithoutUnitSaves()
+        {
+            using (var form = Open())
+            {
+                TakeIn(form, "lbx_InstructionsNumber", "btn_InstructionsNumber_Click", "S5A01");
+                Type(form, 0, "clm_Unit", "台");
+                Type(form, 1, "clm_Unit", null);
+                C<RadioButton>(form, "rbt_Dummy").Checked = true;
+                Type(form, 2, "clm_ModelName", "送料");
+                Type(form, 2, "clm_Quantity", "1");
+                Type(form, 2, "clm_Unit", null);
+                Type(form, 2, "clm_UnitPrice", "500");
+
+                Assert.Contains("登録が完了しました", Register(form, false));
+                Assert.Equal(new[] { "3", "2", "0" }, Lines(Slip(form), "単位"));
             }
         }
 

@@ -1,5 +1,6 @@
 using System;
 using System.Data;
+using System.Linq;
 using System.IO;
 using System.Globalization;
 using System.Windows.Forms;
@@ -701,6 +702,20 @@ namespace SalesInput
                 if (e.Control is DataGridViewComboBoxEditingControl)
                 {
                     DataGridView grid_combo = (DataGridView)sender;
+                    // Mono の編集用コンボボックスはセルの値を選ばない(前に選んだ項目のまま)ので、セルのID(編集を取り消したセルではその文字列)の
+                    // 項目を選ぶ。一度目の -1 ではリストの位置を先頭に戻してその項目を選び直すので二度設定する(.NET では選択済み)
+                    ComboBox comboBox = (ComboBox)e.Control;
+                    DataGridViewCell cell = grid_combo.CurrentCell;
+                    DataTable list = (DataTable)comboBox.DataSource;
+                    int index = cell.Value == null ? -1 : list.Rows.IndexOf(list.Rows.Cast<DataRow>().FirstOrDefault(item => item["Value"].ToString().Equals(cell.Value.ToString())));
+                    comboBox.SelectedIndex = index;
+                    comboBox.SelectedIndex = index;
+                    // Mono は確定した表示名をセルの値の型(IDの int)に変換できず編集を終えられないので、編集中のIDは文字列にする
+                    // (確定した名称は grid_CellEndEdit でIDに戻る)
+                    if (Type.GetType("Mono.Runtime") != null && cell.Value != null)
+                    {
+                        cell.Value = cell.Value.ToString();
+                    }
                 }
 
             }
@@ -746,7 +761,19 @@ namespace SalesInput
                     return;
                 }
 
-                if (grid.Columns[e.ColumnIndex].Name.Equals(clm_Quantity.Name))
+                if (grid.Columns[e.ColumnIndex] is DataGridViewComboBoxColumn)
+                {
+                    // Mono のコンボボックスセルは DisplayMember で表示しないので、ID(編集を取り消したセルではその文字列)はその名称で表示する
+                    // (.NET ではここの値は既に名称)
+                    DataTable list = ((DataGridViewComboBoxColumn)grid.Columns[e.ColumnIndex]).DataSource as DataTable;
+                    DataRow named = list == null ? null : list.Rows.Cast<DataRow>().FirstOrDefault(item => item["Value"].ToString().Equals(e.Value.ToString()));
+                    if (named != null)
+                    {
+                        e.Value = named["Display"];
+                        e.FormattingApplied = true;
+                    }
+                }
+                else if (grid.Columns[e.ColumnIndex].Name.Equals(clm_Quantity.Name))
                 {
                     // The stored text is turned into a number so the column's numeric format
                     // applies. Text that does not parse shows an error box instead.

@@ -1,5 +1,6 @@
 using System;
 using System.Data;
+using System.Linq;
 using System.Windows.Forms;
 using System.Collections.Generic;
 
@@ -48,6 +49,14 @@ namespace SalesInput
                 }
 
                 string columnName = this.grid.Columns[e.ColumnIndex].Name;
+
+                // Mono のコンボボックスセルは確定で表示名(選ばなければ "")を値にするので、名称はIDに、"" は未選択に戻す(.NET では値は既にID)
+                DataGridViewComboBoxCell comboCell = grid.Rows[e.RowIndex].Cells[e.ColumnIndex] as DataGridViewComboBoxCell;
+                if (comboCell != null && comboCell.Value is string)
+                {
+                    DataRow named = ((DataTable)comboCell.DataSource).Rows.Cast<DataRow>().FirstOrDefault(item => item["Display"].Equals(comboCell.Value));
+                    comboCell.Value = named == null ? null : named["Value"];
+                }
 
                 if (columnName.Equals(clm_Detail.Name))
                 {

@@ -841,6 +841,21 @@ namespace SalesInput
                         clm_Detail_Cmb.DisplayMember = "Display";
                     }
                 }
+
+                // Mono は列のリストをセルのひな形にだけ設定するので、既にある行(最初の入力行)のセルにも設定する(.NET では設定済み)
+                foreach (DataGridViewRow gridRow in grid.Rows)
+                {
+                    foreach (DataGridViewComboBoxColumn column in new[] { clm_Unit, clm_Detail })
+                    {
+                        DataGridViewComboBoxCell cell = (DataGridViewComboBoxCell)gridRow.Cells[column.Index];
+                        if (cell.DataSource == null)
+                        {
+                            cell.DataSource = column.DataSource;
+                            cell.ValueMember = column.ValueMember;
+                            cell.DisplayMember = column.DisplayMember;
+                        }
+                    }
+                }
             }
             catch (Exception ex)
             {
