@@ -395,7 +395,7 @@ namespace CommonProcessLib.Control.DataGridViewControl
             {
                 // The count is read once and row 0 is removed that many times, because the indexes
                 // shift after each removal.
-                int rowCount = target.Rows.Count;
+                int rowCount = target.NewRowIndex >= 0 ? target.Rows.Count - 1 : target.Rows.Count;
                 for (int i = 0; i < rowCount; i++)
                 {
                     target.Rows.RemoveAt(0);
@@ -479,8 +479,7 @@ namespace CommonProcessLib.Control.DataGridViewControl
                 // their defaults.
                 if (length > target.Columns.Count){ return -1; }
 
-                target.Rows.Add();
-                int rowIndex = target.Rows.Count - 1;
+                int rowIndex = target.Rows.Add();
                 SetDataForRow(rowIndex, addData);
 
                 // The new row count is returned, which is one more than the index of the added
@@ -619,7 +618,7 @@ namespace CommonProcessLib.Control.DataGridViewControl
                 foreach (DataGridViewControlData controlData in controlDataList)
                 {
                     // A null value in an optional combo column leaves that cell's list untouched.
-                    if (addData[controlData.colIndex] == null && !controlData.Isindispensable) { continue; }
+                    if ((controlData.colIndex >= addData.Length || addData[controlData.colIndex] == null) && !controlData.Isindispensable) { continue; }
 
                     DataTable controlDt = null;
                     
@@ -628,14 +627,14 @@ namespace CommonProcessLib.Control.DataGridViewControl
                         controlDt = controlData.dt.Copy();
                     }
 
-                    Object val = addData[controlData.colIndex];
+                    Object val = controlData.colIndex < addData.Length ? addData[controlData.colIndex] : null;
 
                     bool isReg = false;
 
                     // A combo cell accepts only values present in its list, so any value missing
                     // from column 0 is added as a new row to this cell's copy before the value is
                     // assigned.
-                    if (val != null)
+                    if (val != null && controlDt != null)
                     {
                         foreach (DataRow controlDr in controlDt.Rows)
                         {
@@ -649,7 +648,7 @@ namespace CommonProcessLib.Control.DataGridViewControl
 
                     // Column 0 is matched with Equals, so the types must agree. An int key does
                     // not match a long or string column, and the value is then added again.
-                    if (!isReg)
+                    if (!isReg && controlDt != null)
                     {
                         controlDt.Rows.Add(new Object[] { val });
                     }
