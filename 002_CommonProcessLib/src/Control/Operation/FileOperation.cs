@@ -102,11 +102,11 @@ namespace CommonProcessLib.Control.Operation
             }
             catch (IOException)
             {
-                return true;
+                return false;
             }
             catch (UnauthorizedAccessException)
             {
-                return true;
+                return false;
             }
             catch (Exception ex)
             {
