@@ -35,6 +35,12 @@ namespace Microsoft.Office.Interop.Excel
             get { return workbooks; }
         }
 
+        /// <summary>Ends the application: workbooks still open are closed and their changes dropped.</summary>
+        public void Quit()
+        {
+            workbooks.CloseAll();
+        }
+
         /// <summary>
         /// Excel asks the Japanese IME for the reading (furigana). There is no IME here, so only text whose
         /// reading is the text itself is handled: hiragana comes back as katakana, other kana, Latin letters,
@@ -107,6 +113,14 @@ namespace Microsoft.Office.Interop.Excel
         internal void Remove(Workbook book)
         {
             open.Remove(book);
+        }
+
+        internal void CloseAll()
+        {
+            foreach (Workbook book in open.ToArray())
+            {
+                book.Close(false);
+            }
         }
     }
 }

@@ -411,8 +411,12 @@ namespace CommonProcessLib.ExcelOutput
 
             if (this.app != null)
             {
-                // Releasing the reference does not call Quit; GC.Collect follows so that leftover
-                // references can be finalized.
+                // Quit is called only when the workbook was closed; GC.Collect follows so that
+                // leftover references can be finalized.
+                if (this.IsCloseBook)
+                {
+                    this.app.Quit();
+                }
                 Marshal.ReleaseComObject(this.app);
                 this.app = null;
             }
