@@ -132,7 +132,7 @@ namespace CommonProcessLib.Process
 
             // Takes the last ByteSize bytes. Example: ("abcde", 2) reads index 3 for 2 bytes and
             // gives "de".
-            return encoding.GetString(tmp, tmp.Length - ByteSize, ByteSize);
+            return encoding.GetString(tmp, tmp.Length - Math.Min(ByteSize, tmp.Length), Math.Min(ByteSize, tmp.Length));
         }
 
         /// <summary>
