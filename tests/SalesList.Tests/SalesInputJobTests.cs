@@ -163,6 +163,39 @@ namespace SalesList.Tests
         }
 
         [Fact]
+        public void ADiscountAfterAFullLastPageOfTheDeliveryNoteGoesOnANewPage()
+        {
+            Directory.CreateDirectory(Globals.InitParam.NAS.GeneralAffairsPath);
+            // 42 lines fill the first page (18) and the second (24)
+            TestSupport.Sql("INSERT INTO 見積管理テーブル (見積番号, 顧客id, 請求先no, 営業担当者) VALUES ('Q5A-03', 1, 1, 1); INSERT INTO 見積明細テーブル VALUES " +
+                string.Join(",", Enumerable.Range(1, 42).Select(i => "('Q5A-03', 1, " + i + ", '部品" + i + "', 1, '3Dデータ作成', 1, 1, 100)")));
+            using (var form = Open())
+            {
+                TakeIn(form, "tbx_EstimateNum", "btn_EstimateNum_Click", "Q5A-03");
+                C<TextBox>(form, "tbx_Discount").Text = "100";
+                C<RadioButton>(form, "rbt_Dummy").Checked = true;
+                C<RadioButton>(form, "rdb_Confirm").Checked = true;
+
+                Assert.Contains("納品書を出力しますか？", Register(form, true));
+
+                string path = Directory.GetFiles(Directory.GetCurrentDirectory(), Slip(form) + "_*.xls", SearchOption.AllDirectories).Single();
+                var book = new ExcelObject(false, false, path);
+                try
+                {
+                    Assert.Equal(3, book.getSheetCount());
+                    book.ActivateSheet(2);
+                    Assert.Equal("部品42,3Dデータ作成", book.getCellData(25, 4));
+                    book.ActivateSheet(3);
+                    Assert.Equal("出精値引き", book.getCellData(25, 4));
+                }
+                finally
+                {
+                    book.Release();
+                }
+            }
+        }
+
+        [Fact]
         public void DollarSlipWritesTheEnglishDeliveryNoteLocallyWhenTheNasIsMissing()
         {
             Globals.InitParam.NAS.GeneralAffairsPath = ".\\nas\\NoShare5A";

@@ -362,7 +362,7 @@ namespace SalesInput
                         {
                             // When this holds, another page is added before the discount, so the
                             // discount row lands on a fresh sheet.
-                            if (RowMax2nd <= (GridRowCnt % (RowMax2nd * (SheetCount -1) - RowMax1st)))
+                            if (RowMax2nd <= (GridRowCnt - (RowMax2nd * (SheetCount -2) + RowMax1st)))
                             {
                                 SheetCount++;
                                 xls.ExcelSheetCopy(SheetCount);
