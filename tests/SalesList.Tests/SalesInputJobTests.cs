@@ -196,6 +196,20 @@ namespace SalesList.Tests
         }
 
         [Fact]
+        public void LinesTakenInKeepTheirInstructionNumberWhenTheMemoNamesIt()
+        {
+            TestSupport.Sql("UPDATE 業務マスター SET 売上連絡用メモ = 'S5A01は月末締め' WHERE 業務id = 5101");
+            using (var form = Open())
+            {
+                TakeIn(form, "lbx_InstructionsNumber", "btn_InstructionsNumber_Click", "S5A01");
+
+                Assert.Contains("登録が完了しました", Register(form, false));
+
+                Assert.Equal(new[] { "S5A01", "S5A01" }, Lines(Slip(form), "指示書no"));
+            }
+        }
+
+        [Fact]
         public void DollarSlipWritesTheEnglishDeliveryNoteLocallyWhenTheNasIsMissing()
         {
             Globals.InitParam.NAS.GeneralAffairsPath = ".\\nas\\NoShare5A";

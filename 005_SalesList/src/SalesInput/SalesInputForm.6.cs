@@ -187,10 +187,10 @@ namespace SalesInput
                         estimationNumber += row["見積番号"].ToString();
                         estimationNumber += Environment.NewLine;
 
-                        // Resets the quote-number text to the estimate list so far. The extra
-                        // quote numbers then append after it. If a later row adds a new estimate
-                        // number, the quote numbers gathered from earlier rows are overwritten.
-                        costQuoteNo = estimationNumber;
+                        // Appends the new estimate number to the quote-number text. The extra
+                        // quote numbers gathered from earlier rows are kept.
+                        costQuoteNo += row["見積番号"].ToString();
+                        costQuoteNo += Environment.NewLine;
                     }
 
                     //見積書管理サブ画面で記入した番号
@@ -394,13 +394,8 @@ namespace SalesInput
                     string englishColName = "指示書no";
                     if (row.Table.Columns.Contains(englishColName))
                     {
-                        // This tests processMemo, not the instruction numbers already gathered. An
-                        // instruction number that appears inside the memo text is left unset on
-                        // the line.
-                        if (processMemo.IndexOf(row[englishColName].ToString()) == -1)
-                        {
-                            addSalesListDatas.InstructionsNo = row[englishColName].ToString();
-                        }
+                        // Every line keeps its own instruction number.
+                        addSalesListDatas.InstructionsNo = row[englishColName].ToString();
                     }
 
                     SalesListDatas.Add(addSalesListDatas);
