@@ -115,6 +115,8 @@ namespace SalesList
             rt.TaxationMethod = this.TaxationMethod;
             rt._consumptionTaxTableData = this._consumptionTaxTableData.deepCopy();
             rt.SendStatus = this.SendStatus;
+            rt.CurrencyFlag = this.CurrencyFlag;
+            rt.ExchangeRate = this.ExchangeRate;
             return rt;
         }
 
