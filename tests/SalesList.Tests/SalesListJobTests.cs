@@ -264,6 +264,24 @@ namespace SalesList.Tests
         }
 
         [Fact]
+        public void InvoiceClaimAmountIsTheGrandTotalLessTheDiscount()
+        {
+            int slip = Slip(5301, new DateTime(2026, 4, 6), new DateTime(2026, 4, 30), new object[] { "筐体", 1, 1000 });
+            TestSupport.Sql("UPDATE 売上管理テーブル SET 合計から値引 = 100 WHERE 伝票番号 = " + slip);
+            using (var form = Open())
+            {
+                Search(form);
+                Tick(form, slip);
+
+                Assert.Empty(Click(form, "btn_InvoicePrint_Click"));
+
+                string path = Invoice((int)Invoices(slip).Rows[0]["請求書番号"]);
+                Assert.EndsWith("1，000", Cell(path, 1, 39, 66));
+                Assert.EndsWith("1，000", Cell(path, 1, 13, 21));
+            }
+        }
+
+        [Fact]
         public void ReissueVoidsTheOldInvoiceAndMovesItsFileAside()
         {
             int slip = Slip(5301, new DateTime(2026, 7, 3), new DateTime(2026, 7, 31), new object[] { "筐体", 1, 1000 });

@@ -760,12 +760,12 @@ namespace SalesList
                         logCsvStr = CommonConstantClass.ReplaceComma(totalTaxAmount.ToString("C0", culture));
                         excelObj.SetTextForRange(TitleTaxCol, 13, TitleTaxCol, 13, logCsvStr);
                     }
-                    logCsvStr = CommonConstantClass.ReplaceComma((totalPriceAmount + totalTaxAmount).ToString("C0", culture));
+                    logCsvStr = CommonConstantClass.ReplaceComma((totalPriceAmount + totalTaxAmount + SubTotalAmount).ToString("C0", culture));
                     excelObj.SetTextForRange(TitleClaimCol, 13, TitleClaimCol, 13, logCsvStr);
                 }
                 else
                 {
-                    logCsvStr = CommonConstantClass.ReplaceComma((totalPriceAmount + totalTaxAmount).ToString("C2", culture));
+                    logCsvStr = CommonConstantClass.ReplaceComma((totalPriceAmount + totalTaxAmount + SubTotalAmount).ToString("C2", culture));
                     excelObj.SetTextForRange(TitleAmountCol, 13, TitleAmountCol, 13, logCsvStr);
                 }
 
