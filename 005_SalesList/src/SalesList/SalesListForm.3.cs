@@ -66,10 +66,10 @@ namespace SalesList
                         String billing = row.Cells[this.clm_A_Billing_Name.Name].Value.ToString();
                         String customer = row.Cells[this.clm_A_CustomerName.Name].Value.ToString();
                         DateTime paymentDate = DateTime.Parse(row.Cells[this.clm_A_PaymentDate.Name].Value.ToString());
-                        // The direct cast to int throws if the cell holds DBNull or a boxed value
-                        // of another type. The null guard used when a group is created does not
-                        // protect this comparison.
-                        int currencyFlag = (int)row.Cells[this.clm_CurrencyFlag.Name].Value;
+                        // The cast to int throws if the cell holds a boxed value of another type.
+                        // An empty cell is read as 0, the same as when a group is created.
+                        object currencyValue = row.Cells[this.clm_CurrencyFlag.Name].Value;
+                        int currencyFlag = (currencyValue != null && !string.IsNullOrEmpty(currencyValue.ToString())) ? (int)currencyValue : 0;
 
                         if (d.BillingDate.CompareTo(billingDate) == 0 &&
                             d.Billing.Equals(billing) &&
