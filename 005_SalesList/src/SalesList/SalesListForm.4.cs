@@ -641,10 +641,11 @@ namespace SalesList
                     DateTime dateTimeDocument = dtp_EndDocumentDate.Value.Value;
                     int month = DateTime.DaysInMonth(dateTimeDocument.Year, dateTimeDocument.Month);
                     dateTimeDocument = new DateTime(dateTimeDocument.Year, dateTimeDocument.Month, month);
-                    // With JapaneseCalendar, yy gives the era year, and the fixed H. prefix is
-                    // then added in front of it.
+                    // With JapaneseCalendar, yy gives the era year, and the letter of that date's
+                    // era is then added in front of it.
                     string torihikiDate = dateTimeDocument.ToString("yy/MM/dd", jaJPCultureInfo);
-                    torihikiDate = string.Format("H.{0}",torihikiDate);
+                    int era = jaJPCultureInfo.DateTimeFormat.Calendar.GetEra(dateTimeDocument);
+                    torihikiDate = string.Format("{0}.{1}", "MTSHR".Substring(era - 1, 1), torihikiDate);
                     string kanjoName = datas.data[0].BillingName;
                     kanjoName = CommonConstantClass.changeAbbreviation(kanjoName);
                     string taxName = string.Empty;
