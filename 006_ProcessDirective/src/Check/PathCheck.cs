@@ -165,11 +165,12 @@ namespace ProcessDirective.Check
                             this.registPath = checkPath;
                             return RETURN_CHECK_TYPE.TYPE_DATADIRECTORY;
                         }
-                        else
+                        else if (!Directory.Exists(nas))
                         {
                             this.registPath = C_DRIVE_PATH;
                             return RETURN_CHECK_TYPE.TYPE_C_DRIVE;
                         }
+                        break;
                 }
 
                 // DataDirectory
