@@ -604,7 +604,8 @@ namespace ProcessDirective
                     }
 
                     // 集計日セット用のリストに格納する
-                    if (!string.IsNullOrEmpty(workEndSet) && !string.IsNullOrEmpty(deliveryEndSet))
+                    if (!string.IsNullOrEmpty(workEndSet) && !string.IsNullOrEmpty(deliveryEndSet)
+                        && string.IsNullOrEmpty((string)this.dgvProgress.Rows[Row].Cells[(int)RowIndex.集計日].Value))
                     {
                         targetWrkNos.Add(wrkDetailNo);
                     }
@@ -663,8 +664,8 @@ namespace ProcessDirective
                         if (chechData)
                         {
                             DataRow summarisationRow = accRow[0];
-                            // The totals date is today's date, and it is written again each time
-                            // another finished order of the same group is saved.
+                            // The totals date is today's date; orders already showing a totals
+                            // date are not queued, so an earlier date is kept.
                             dbAccess.UpDatet業務マスターFor集計日(summarisationRow["集計用指示書no"].ToString(), DateTime.Now.Date);
                         }
                     }
