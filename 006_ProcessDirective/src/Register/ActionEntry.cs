@@ -64,13 +64,14 @@ namespace ProcessDirective.Register
 
                 業務詳細マスターTableAccessor manaDetailMasAccess;
                 string outMessage;
+                HashSet<int> deletedDetailIds = new HashSet<int>();
                 foreach (var temp in manDayDatas)
                 {
                     manaDetailMasAccess = new 業務詳細マスターTableAccessor(Accessor.Db.PostgreSQL);
-                    if (delFlag)
+                    if (delFlag && deletedDetailIds.Add(temp.業務ID))
                     {
-                        // Deletion is by each detail's 業務ID, and 0 rows is accepted, so a key
-                        // already removed on an earlier pass does not stop the loop.
+                        // Deletion is by each detail's 業務ID, once per distinct key, and 0 rows
+                        // is accepted, so a key with no existing rows does not stop the loop.
                         delRtn = manaDetailMasAccess.DeleteByKey(temp.業務ID);
                         if (delRtn == -1)
                         {
