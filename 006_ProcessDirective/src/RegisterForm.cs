@@ -88,6 +88,11 @@ namespace ProcessDirective
         /// <param name="e">イベント引数</param>
         private void dgvPartsInfo_UserDeletingRow(object sender, DataGridViewRowCancelEventArgs e)
         {
+            // 10行目以降はテキストボックス等と対応しないため処理しない
+            if (e.Row.Index >= 10)
+            {
+                return;
+            }
             // 削除行の部品番号テキストボックスを空文字で初期化
             this.partsTexts[e.Row.Index].Text = string.Empty;
             // 削除行の概要シートのファイルパスを空文字に入れる 
@@ -284,10 +289,12 @@ namespace ProcessDirective
                     {
                         //ランクIDに取得した最大ランクIDを代入
                         List<Object> data = datas_maxClientRank[0];
-                        // MAX over a table always returns one row, so this cast relies on the
-                        // table holding at least one row. If it is empty, MAX yields DBNull and
-                        // the cast throws.
-                        maxIdClientRank = (int)data[0];
+                        // MAX over a table always returns one row. If the table is empty, MAX
+                        // yields DBNull and the rank id stays 0.
+                        if (data[0] != null && !(data[0] is DBNull))
+                        {
+                            maxIdClientRank = (int)data[0];
+                        }
                     }
                     //ランクIDに1を足す
                     ++maxIdClientRank;

@@ -180,6 +180,29 @@ namespace ProcessDirective.Tests
         }
 
         [Fact]
+        public void Deleting_the_eleventh_part_with_the_Delete_key_keeps_the_first_ten()
+        {
+            using (var form = TestEnv.OpenRegisterForm(true))
+            {
+                Fill(form, TestEnv.NewNo());
+                DataGridView grid = Control<DataGridView>(form, "dgvPartsInfo");
+                var parts = Control<ProcessDirectiveDataGridViewControl>(form, "dgvControl");
+                for (int i = 3; i <= 11; i++)
+                {
+                    parts.Insert(grid.NewRowIndex, new object[] { null, null, "部品" + i, null, "1", null, null, null, null, null, null });
+                }
+                grid.CurrentCell = grid.Rows[10].Cells[2];
+                grid.ClearSelection();
+                grid.Rows[10].Selected = true;
+                typeof(Control).GetMethod("OnKeyDown", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(grid, new object[] { new KeyEventArgs(Keys.Delete) });
+                Application.DoEvents();
+
+                Assert.Equal(new[] { "上ケース", "下ケース", "部品3", "部品4", "部品5", "部品6", "部品7", "部品8", "部品9", "部品10" },
+                    grid.Rows.Cast<DataGridViewRow>().Where(row => !row.IsNewRow).Select(row => row.Cells[2].Value));
+            }
+        }
+
+        [Fact]
         public void A_new_instruction_with_two_parts_is_saved_and_read_back()
         {
             string no = TestEnv.NewNo();
