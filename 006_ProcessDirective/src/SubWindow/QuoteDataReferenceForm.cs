@@ -39,8 +39,8 @@ namespace ProcessDirective.SubWindow
         private string _loginID;
         private string _password;
         /// <summary>
-        /// Counts arrivals on the login page. Nothing here resets it, so the count carries over
-        /// when HideForm sends the browser back to the login page.
+        /// Counts arrivals on the login page. HideForm resets it before sending the browser back
+        /// to the login page, so each showing starts from zero.
         /// </summary>
         private int _loginCount;
 
@@ -126,6 +126,7 @@ namespace ProcessDirective.SubWindow
                 // The form is hidden rather than disposed. Load runs only once per instance, so
                 // the navigation below is what restarts the sign-in chain for the next showing.
                 this.Hide();
+                this._loginCount = 0;
                 //ログイン画面に遷移
                 string LOGIN_VIEW_URL = this._BaseURL + InitParam.Web.LoginViewURL;
                 this.web_View.Navigate(LOGIN_VIEW_URL);
