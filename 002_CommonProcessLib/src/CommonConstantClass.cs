@@ -343,8 +343,7 @@ namespace CommonProcessLib
         /// <returns></returns>
         public static string getPhonetic(string text) {
 
-            // Starts an Excel instance for each call and never quits or releases it, so each call
-            // can leave an Excel process running.
+            // Starts an Excel instance for each call and quits it once the reading is taken.
             Excel.Application xlApp = new Excel.ApplicationClass();
 
             string readData = text;
@@ -352,6 +351,7 @@ namespace CommonProcessLib
 
 
             transData = xlApp.GetPhonetic(readData);
+            xlApp.Quit();
 
             return transData;
 
