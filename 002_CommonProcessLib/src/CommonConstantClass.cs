@@ -183,15 +183,14 @@ namespace CommonProcessLib
         {
             // Round-trips the text through code page 932. Any character it cannot encode comes
             // back replaced, so the strings differ and the check fails.
-            string pattern = targetStr;
             bool ret = false;
 
             // 文字列をSJISコードに変更し再び文字列に戻す
-            byte[] b1 = System.Text.Encoding.GetEncoding(932).GetBytes(pattern);
-            string productCode = System.Text.Encoding.GetEncoding(932).GetString(b1);
+            byte[] b1 = System.Text.Encoding.GetEncoding(932).GetBytes(targetStr);
+            string roundTripped = System.Text.Encoding.GetEncoding(932).GetString(b1);
 
             // 同一でなければ
-            if (!productCode.Equals(pattern))
+            if (!roundTripped.Equals(targetStr))
             {
                 ret = false;
             }

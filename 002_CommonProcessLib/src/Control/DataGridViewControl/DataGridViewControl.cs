@@ -125,7 +125,7 @@ namespace CommonProcessLib.Control.DataGridViewControl
                     // the result pairs it with the text from column 1.
                     if (cell is DataGridViewComboBoxCell)
                     {
-                        DataGridViewComboBoxCell comboboxCell = (DataGridViewComboBoxCell)(object)cell;
+                        DataGridViewComboBoxCell comboboxCell = (DataGridViewComboBoxCell)cell;
                         DataTable controlDt = (DataTable)comboboxCell.DataSource;
                         string cellItemToString = null; 
                         
@@ -211,7 +211,7 @@ namespace CommonProcessLib.Control.DataGridViewControl
                 {
                     if (col is DataGridViewComboBoxColumn && col.Index == colIndex)
                     {
-                        DataGridViewComboBoxColumn combobox = (DataGridViewComboBoxColumn)(object)col;
+                        DataGridViewComboBoxColumn combobox = (DataGridViewComboBoxColumn)col;
 
                         // A one-column table is added to Items and not bound. Items are appended
                         // without clearing, so calling this twice shows each entry twice.
@@ -312,7 +312,7 @@ namespace CommonProcessLib.Control.DataGridViewControl
 
                 if(cell != null && cell is DataGridViewComboBoxCell)
                 {
-                    DataGridViewComboBoxCell combobox = (DataGridViewComboBoxCell)(object)cell;
+                    DataGridViewComboBoxCell combobox = (DataGridViewComboBoxCell)cell;
 
                     // A one-column table replaces the cell's Items list. Wider tables are bound
                     // with column 0 as the value and column 1 as the display text.
@@ -365,7 +365,7 @@ namespace CommonProcessLib.Control.DataGridViewControl
                 // empty table, and an unbound one by clearing Items.
                 if (cell is DataGridViewComboBoxCell && cell != null)
                 {
-                    DataGridViewComboBoxCell combobox = (DataGridViewComboBoxCell)(object)cell;
+                    DataGridViewComboBoxCell combobox = (DataGridViewComboBoxCell)cell;
                     DataTable dt = (DataTable)combobox.DataSource;
 
                     if (dt == null){
@@ -678,7 +678,7 @@ namespace CommonProcessLib.Control.DataGridViewControl
         /// DataGridViewコントロールにコピー情報を挿入するメソッドです。
         /// </summary>
         /// <returns></returns>
-        bool Copy()
+        bool PasteCopyBuffer()
         {
             try
             {
@@ -823,7 +823,7 @@ namespace CommonProcessLib.Control.DataGridViewControl
                 else if (e.KeyCode == Keys.V && (e.Modifiers & Keys.Control) == Keys.Control && copyBuffer != null)
                 {
                     // Paste is allowed after any Ctrl+C, even one that buffered no rows.
-                    Copy();
+                    PasteCopyBuffer();
                 }
             }
             catch (Exception e2)
