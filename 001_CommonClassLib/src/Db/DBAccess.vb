@@ -1870,7 +1870,6 @@ Namespace Db
                 Create伝票番号郡ForWhere = String.Format("{0} {1},", Create伝票番号郡ForWhere, tmp)
             Next
 
-            'MODIFY 2016/8/12
             '余分な,を削除
             Create伝票番号郡ForWhere = Create伝票番号郡ForWhere.TrimEnd(","c)
             Create伝票番号郡ForWhere &= ")"
@@ -2070,7 +2069,6 @@ Namespace Db
                     sql &= String.Format("'{0}'),", "1")
                 Next
 
-                'MODIFY 2016/8/12
                 '余分な,を削除
                 sql = sql.TrimEnd(","c)
                 Dim da As NpgsqlCommand = New NpgsqlCommand(sql, Me._con)
@@ -2107,7 +2105,6 @@ Namespace Db
                 ' statement runs.
                 sql &= String.Format(" {0}),", 請求先no)
 
-                'MODIFY 2016/8/12
                 '余分な,を削除
                 sql = sql.TrimEnd(","c)
 
@@ -2380,7 +2377,6 @@ Namespace Db
                 sql &= String.Format("{0}, ", 入金金額)
                 sql &= String.Format("{0}, ", 登録者)
                 sql &= String.Format("'{0}', ", EscapeSqlText(備考))
-                'MODIFY 2015/8/8
                 sql &= String.Format("'{0}')", Date.Now.ToString("yyyy-MM-dd"))
 
                 Dim da As NpgsqlCommand = New NpgsqlCommand(sql, Me._con)

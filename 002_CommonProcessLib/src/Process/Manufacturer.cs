@@ -78,7 +78,6 @@ namespace CommonProcessLib.Process
 				CommonClassLib.Globals.Accessor.Db.PostgreSQL.Disconnect();
 			}
 		}
-		//20160808	電子化システム 合議区分項目追加 ADD S
 		public static List<メーカーマスターTableDataSetType> GetBushoData()
 		{
 			Accessor.Db.PostgreSQL.Connect();
@@ -103,7 +102,6 @@ namespace CommonProcessLib.Process
 				CommonClassLib.Globals.Accessor.Db.PostgreSQL.Disconnect();
 			}
 		}
-		//20160808	電子化システム 合議区分項目追加 ADD E
 
 		public static メーカーマスターTableDataSetType _GetData(int 顧客ID, string メーカーID)
 		{

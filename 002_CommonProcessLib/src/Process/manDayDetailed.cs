@@ -7,7 +7,6 @@ using CommonClassLib.Types.Db.Tables.PostgreSQL;
 using CommonClassLib.Const.Db.Tables;
 using CommonClassLib.Accessor.Db;
 using CommonClassLib.Accessor.Db.Tables.PostgreSQL;
-//2016/07/21  工数詳細マスター追加を以下の通り変更
 namespace CommonProcessLib.Process
 {
     /// <summary>
@@ -17,7 +16,6 @@ namespace CommonProcessLib.Process
     {
         #region static メソッド
 
-        //20160808 電子化システム (工数詳細マスター)、library追加 MOD S
         public static 工数詳細マスターTableDataSetType GetDatasBy(int 工数ID,int NO3, int NO4, DateTime 開始時間)
         {
             Accessor.Db.PostgreSQL.Connect();
@@ -43,7 +41,6 @@ namespace CommonProcessLib.Process
                 CommonClassLib.Globals.Accessor.Db.PostgreSQL.Disconnect();
             }
         }
-        //20160718 電子化システム 工数詳細デーブル設計書に基づいて修正
         public static 工数詳細マスターTableDataSetType GetDatasBy2(int 工数ID, int NO3, int NO4, DateTime 開始時間)
         {
             try
@@ -63,7 +60,6 @@ namespace CommonProcessLib.Process
                 throw e;
             }
          }
-        //20160808 電子化システム 工数詳細マスター、library追加 MOD E
 
         public static 工数詳細マスターTableDataSetType GetDatasByWorkDetailID(int 工数詳細ID)
         {

@@ -335,7 +335,7 @@ namespace SalesList
                     tempTotalTaxAmount = 0;
                     if (checkedSales.isCheck && !dictionary.ContainsKey(checkedSales.SlipNum))
                     {
-                        //((new2_1)10/25）伝票番号がダブっていたら追加しない
+                        //伝票番号がダブっていたら追加しない
                         dictionary.Add(checkedSales.SlipNum, checkedSales.SlipNum);
                         // The first printed slip supplies the closing day, billing date and
                         // customer code in the header. All checked slips share these values by the

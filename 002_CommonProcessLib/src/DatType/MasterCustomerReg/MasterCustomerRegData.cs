@@ -40,7 +40,6 @@ namespace DatType.MasterCustomerReg
         public Nullable<int>   Fraction;
         /// <summary>敬称</summary>
         public string Title;
-        //20150508      請求書PG 税区分 消費税計算方式区分 課税区分 電算区分 請求取引先区分 ADD S
         /// <summary>消費税計算方式区分</summary>
         public int TaxationMethod;
         /// <summary>課税区分</summary>
@@ -55,16 +54,11 @@ namespace DatType.MasterCustomerReg
         public Nullable<System.DateTime> BillingInputDate;
         /// <summary>請求取引先区分</summary>
         public string BillingName;
-        //20150508      請求書PG 税区分 消費税計算方式区分 課税区分 電算区分 請求取引先区分 ADD E
-        //20150527　統合請求書 取引先区分 ADD S
         /// <summary>取引先区分</summary>
         public string TradeClassification;
-        //20150527　統合請求書 取引先区分 ADD E
 
-        //20150929  請求書エクセル出力処理(セグメント) MOD S
         /// <summary>取引先区分セグメント</summary>
         public string CustomerSegments;
-        //20150929  請求書エクセル出力処理(セグメント) MOD E
 
         //
         // コンストラクタ
