@@ -196,10 +196,10 @@ namespace CommonProcessLib.ExcelOutput
         /// </summary>
         /// <param name="Point_X">開始座標Ｘ</param>
         /// <param name="Point_Y">開始座標Ｙ</param>
-        /// <param name="Size_Width">終了座標Ｘ</param>
-        /// <param name="Size_Height">終了座標Ｙ</param>
+        /// <param name="End_X">終了座標Ｘ</param>
+        /// <param name="End_Y">終了座標Ｙ</param>
         /// <param name="Text">文字</param>
-        public void SetTextForRange(int Point_X, int Point_Y, int Size_Width, int Size_Height, string Text)
+        public void SetTextForRange(int Point_X, int Point_Y, int End_X, int End_Y, string Text)
         {
             try
             {
@@ -208,7 +208,7 @@ namespace CommonProcessLib.ExcelOutput
 
                 // Cells takes row then column, so the Y values go first; for example X=2, Y=3,
                 // width 4, height 5 covers B3:D5.
-                objRng = activateSheet.Range[objRngs[Point_Y, Point_X], objRngs[Size_Height, Size_Width]];
+                objRng = activateSheet.Range[objRngs[Point_Y, Point_X], objRngs[End_Y, End_X]];
                 // A single string assigned to a multi-cell range is written into every cell of the
                 // range.
                 objRng.Value2 = Text;
@@ -293,9 +293,9 @@ namespace CommonProcessLib.ExcelOutput
         /// </summary>
         /// <param name="Point_X">開始座標Ｘ</param>
         /// <param name="Point_Y">開始座標Ｙ</param>
-        /// <param name="Size_Width">終了座標Ｘ</param>
-        /// <param name="Size_Height">終了座標Ｙ</param>
-        public void SetLine(int Point_X, int Point_Y, int Size_Width, int Size_Height)
+        /// <param name="End_X">終了座標Ｘ</param>
+        /// <param name="End_Y">終了座標Ｙ</param>
+        public void SetLine(int Point_X, int Point_Y, int End_X, int End_Y)
         {
             try
             {
@@ -303,7 +303,7 @@ namespace CommonProcessLib.ExcelOutput
                 Excel.Range objRngs = activateSheet.Cells;
 
                 // Coordinates follow the same order as SetTextForRange: row from Y, column from X.
-                objRng = activateSheet.Range[objRngs[Point_Y, Point_X], objRngs[Size_Height, Size_Width]];
+                objRng = activateSheet.Range[objRngs[Point_Y, Point_X], objRngs[End_Y, End_X]];
 
                 objRng.Borders[Excel.XlBordersIndex.xlDiagonalDown].LineStyle = Excel.XlLineStyle.xlLineStyleNone;
                 objRng.Borders[Excel.XlBordersIndex.xlDiagonalUp].LineStyle = Excel.XlLineStyle.xlLineStyleNone;
@@ -328,16 +328,16 @@ namespace CommonProcessLib.ExcelOutput
         /// </summary>
         /// <param name="Point_X">開始座標Ｘ</param>
         /// <param name="Point_Y">開始座標Ｙ</param>
-        /// <param name="Size_Width">終了座標Ｘ</param>
-        /// <param name="Size_Height">終了座標Ｙ</param>
-        public void SetColorForRange(int Point_X, int Point_Y, int Size_Width, int Size_Height, string colorName)
+        /// <param name="End_X">終了座標Ｘ</param>
+        /// <param name="End_Y">終了座標Ｙ</param>
+        public void SetColorForRange(int Point_X, int Point_Y, int End_X, int End_Y, string colorName)
         {
             try
             {
                 Excel.Range objRange;
                 Excel.Range objRngs = activateSheet.Cells;
 
-                objRange = activateSheet.Range[objRngs[Point_Y, Point_X], objRngs[Size_Height, Size_Width]];
+                objRange = activateSheet.Range[objRngs[Point_Y, Point_X], objRngs[End_Y, End_X]];
                 // colorName must be six hex digits in RRGGBB order, e.g. "FF8000" gives R=255,
                 // G=128, B=0; shorter text throws.
                 var drawColor = stringToColor(colorName);
@@ -520,15 +520,15 @@ namespace CommonProcessLib.ExcelOutput
         /// </summary>
         /// <param name="startX"></param>
         /// <param name="startY"></param>
-        /// <param name="endX"></param>
-        /// <param name="endY"></param>
+        /// <param name="offsetX"></param>
+        /// <param name="offsetY"></param>
         /// <param name="data"></param>
-        public void Paste(int startX, int startY, int endX, int endY, object[,] data)
+        public void Paste(int startX, int startY, int offsetX, int offsetY, object[,] data)
         {
             Excel.Range startCellRange = (Excel.Range)activateSheet.Cells[startY, startX];
-            // endX and endY are offsets, not end coordinates; for a 3 by 2 array at (1,1), pass
-            // endX=1 and endY=2 to get A1:B3.
-            Excel.Range endCellRange = (Excel.Range)activateSheet.Cells[startY + endY, startX + endX];
+            // offsetX and offsetY count from the start cell; for a 3 by 2 array at (1,1), pass
+            // offsetX=1 and offsetY=2 to get A1:B3.
+            Excel.Range endCellRange = (Excel.Range)activateSheet.Cells[startY + offsetY, startX + offsetX];
             Excel.Range pasteRange = activateSheet.Range[startCellRange, endCellRange];
             // The array dimensions should match the range; a smaller array fills the extra cells
             // with #N/A.
