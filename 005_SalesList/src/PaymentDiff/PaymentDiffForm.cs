@@ -245,10 +245,10 @@ namespace PaymentDiff
                 }
 
                 // ファイルコピー
-                String estimateFromFilePath = Directory.GetCurrentDirectory() + "\\PaymentDiffExcel\\PaymentDiffExcel.xls";
+                String templateFilePath = Directory.GetCurrentDirectory() + "\\PaymentDiffExcel\\PaymentDiffExcel.xls";
                 // The template is copied over the chosen path, replacing any existing file. All
                 // writes then go to the copy, so the template itself stays unchanged.
-                File.Copy(estimateFromFilePath, saveFilePath, true);
+                File.Copy(templateFilePath, saveFilePath, true);
 
                 excel = new ExcelObject(false, false, saveFilePath);
 

@@ -170,23 +170,23 @@ namespace SalesInput
         /// </summary>
         private void checkTaxExemption()
         {
-            bool r1cheched = false;
+            bool currencyChoiceEnabled = false;
             // Currency choice is only offered for method "3". For every other method, yen is
             // forced so that prices are never shown in dollars.
             if (cmb_TaxationMethod.SelectedItem.Id.Equals("3"))
             {
-                r1cheched = true;
+                currencyChoiceEnabled = true;
             }
             else
             {
-                r1cheched = false;
+                currencyChoiceEnabled = false;
                 //デフォルトに日本円を選択させる
                 rbn_En.Checked = true;
             }
 
-            grb_Currency.Enabled = r1cheched;
-            tbx_Rate.Enabled = r1cheched;
-            btn_Rate.Enabled = r1cheched;
+            grb_Currency.Enabled = currencyChoiceEnabled;
+            tbx_Rate.Enabled = currencyChoiceEnabled;
+            btn_Rate.Enabled = currencyChoiceEnabled;
             // This runs even when rbn_En was already checked, so column formats and totals are
             // always refreshed.
             changeCurrency();
@@ -676,9 +676,9 @@ namespace SalesInput
                         // off and subtracted. For example, with 税 at 10 and a tax-included price
                         // of 1100, the quotient is 110, and UnitPrice becomes 1100 minus the
                         // rounded 110.
-                        double unitPriceNotATax = salesInputData.UnitPriceTax.Value / (double)_consumptionTaxTableData.税;
-                        int fraction = setFraction(unitPriceNotATax);
-                        salesInputData.UnitPrice = (salesInputData.UnitPriceTax.Value - fraction);
+                        double taxPortion = salesInputData.UnitPriceTax.Value / (double)_consumptionTaxTableData.税;
+                        int roundedTax = setFraction(taxPortion);
+                        salesInputData.UnitPrice = (salesInputData.UnitPriceTax.Value - roundedTax);
                     }
                     else
                     {
@@ -748,7 +748,7 @@ namespace SalesInput
         /// </summary>
         private void changeCurrency()
         {
-            bool r1Enabled = false;
+            bool rateEntryEnabled = false;
             CultureInfo currencyCulture = null;
             string currencyFormat = string.Empty;
 
@@ -757,13 +757,13 @@ namespace SalesInput
             // method.
             if (rbn_En.Checked)
             {
-                r1Enabled = true;
+                rateEntryEnabled = true;
                 currencyCulture = CommonConstantClass.EnCultureInfo;
                 currencyFormat = "c0";
             }
             else
             {
-                r1Enabled = false;
+                rateEntryEnabled = false;
                 currencyCulture = CommonConstantClass.DolCultureInfo;
                 currencyFormat = "c2";
             }
@@ -774,8 +774,8 @@ namespace SalesInput
             grid.Columns[clm_UnitPrice.Name].DefaultCellStyle.FormatProvider = currencyCulture;
             grid.Columns[clm_Amount.Name].DefaultCellStyle.FormatProvider = currencyCulture;
 
-            tbx_Rate.Enabled = r1Enabled;
-            btn_Rate.Enabled = r1Enabled;
+            tbx_Rate.Enabled = rateEntryEnabled;
+            btn_Rate.Enabled = rateEntryEnabled;
 
             setUnitPrice();
         }

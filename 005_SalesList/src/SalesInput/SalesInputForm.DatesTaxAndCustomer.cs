@@ -68,44 +68,44 @@ namespace SalesInput
                     {
                         // The detail cell value must parse as an int, or the exception is shown by
                         // the catch below and the row keeps its previous detail fields.
-                        int values = int.Parse(grid.Rows[e.RowIndex].Cells[e.ColumnIndex].Value.ToString());
-                        string values2 = grid.Rows[e.RowIndex].Cells[e.ColumnIndex].Value.ToString();
+                        int detailId = int.Parse(grid.Rows[e.RowIndex].Cells[e.ColumnIndex].Value.ToString());
+                        string detailKey = grid.Rows[e.RowIndex].Cells[e.ColumnIndex].Value.ToString();
                         bool flag = false;
                         // A provisional ID is not a key in _DetailDatas. Its display text is taken
                         // from the combo column's DataTable instead, and the detail row is looked
                         // up by OtherCode.
                         foreach (int item in this._ProvisionalIDList)
                         {
-                            if (item == values)
+                            if (item == detailId)
                             {
-                                DataGridViewComboBoxColumn obj = (DataGridViewComboBoxColumn)grid.Columns[clm_Detail.Name];
-                                DataTable obj2 = (DataTable)obj.DataSource;
-                                string filterExpression = string.Format("Value ={0}", values);
-                                DataRow[] array = obj2.Select(filterExpression);
+                                DataGridViewComboBoxColumn detailColumn = (DataGridViewComboBoxColumn)grid.Columns[clm_Detail.Name];
+                                DataTable detailTable = (DataTable)detailColumn.DataSource;
+                                string filterExpression = string.Format("Value ={0}", detailId);
+                                DataRow[] matches = detailTable.Select(filterExpression);
                                 // Assumes the combo DataTable holds a row whose Value equals the
                                 // provisional ID; an empty Select result throws here.
-                                DataRow dataRow = array[0];
-                                values2 = dataRow["Display"].ToString();
+                                DataRow dataRow = matches[0];
+                                detailKey = dataRow["Display"].ToString();
                                 flag = true;
                                 break;
                             }
                         }
-                        DataRow dataRow2 = null;
+                        DataRow detailRow = null;
                         if (!flag)
                         {
                             // For an ordinary entry the cell value itself is the detail key.
-                            dataRow2 = this._DetailDatas.Find(int.Parse(values2));
+                            detailRow = this._DetailDatas.Find(int.Parse(detailKey));
                         }
                         else
                         {
-                            dataRow2 = this._DetailDatas.Find(OtherCode);
+                            detailRow = this._DetailDatas.Find(OtherCode);
                         }
 
-                        target.ProcessName = dataRow2["工程名"].ToString();
-                        target.ProcessDetailsNo = new int?(int.Parse(dataRow2["工程詳細no"].ToString()));
-                        target.ProcessMoreName = dataRow2["工程詳細名"].ToString();
-                        target.RevenueItemId = new int?(int.Parse(dataRow2["売上項目id"].ToString()));
-                        target.MoreContent = values2;
+                        target.ProcessName = detailRow["工程名"].ToString();
+                        target.ProcessDetailsNo = new int?(int.Parse(detailRow["工程詳細no"].ToString()));
+                        target.ProcessMoreName = detailRow["工程詳細名"].ToString();
+                        target.RevenueItemId = new int?(int.Parse(detailRow["売上項目id"].ToString()));
+                        target.MoreContent = detailKey;
                     }
 
                     // After an import by instruction number, the row is tinted when any field
@@ -671,13 +671,13 @@ namespace SalesInput
         /// <summary>
         /// Recomputes every line's price and amount and the footer totals. Lines missing a price or
         /// a quantity are skipped, contributing nothing to any total. BillingPrice accumulates the
-        /// net amount, num2 the amount including tax, and num3 the tax.
+        /// net amount, totalWithTax the amount including tax, and totalTax the tax.
         /// </summary>
         private void setUnitPrice(_UnitPriceType type)
         {
             double BillingPrice = 0.0;
-            long num2 = 0L;
-            long num3 = 0L;
+            long totalWithTax = 0L;
+            long totalTax = 0L;
             for (int i = 0; i < this._SalesListDatas.Count; i++)
             {
                 double UnitPriceTax, tmpTax;
@@ -714,7 +714,7 @@ namespace SalesInput
                         }
                         tmpTax = CommonConstantClass.getFraction(UnitPriceTax * data.Quantity.Value, Fraction);
 
-                        num2 += (long)tmpTax;
+                        totalWithTax += (long)tmpTax;
                     }
                     else
                     {
@@ -732,7 +732,7 @@ namespace SalesInput
                         // The tax is rounded per line, and the inclusive amount is rounded again
                         // after the tax is added.
                         conTax = this.setFraction(UnitPriceTax * data.Quantity.Value * (double)this._consumptionTaxTableData.税率);
-                        num2 += this.setFraction(conTax + UnitPriceTax * data.Quantity.Value);
+                        totalWithTax += this.setFraction(conTax + UnitPriceTax * data.Quantity.Value);
 
                         if (rbn_En.Checked)
                         {
@@ -756,8 +756,7 @@ namespace SalesInput
                         {
                             nullable2 = new double?(quantity.GetValueOrDefault() * num4);
                         }
-                        double? nullable4 = nullable2;
-                        tmpTax = (double)nullable4.Value;
+                        tmpTax = nullable2.Value;
                     }
 
 
@@ -768,7 +767,7 @@ namespace SalesInput
                     if (data.Quantity.HasValue)
                     {
                         num7 *= data.Quantity.Value;
-                        num3 += conTax;
+                        totalTax += conTax;
 
                         string cmbValue = cmb_TaxationMethod.SelectedItem.Id;
                         // Under method "3" in dollars the line amount is shown unrounded; every
@@ -814,16 +813,16 @@ namespace SalesInput
             // rounding.
             if (_UnitPriceType.UnitPriceTypeD == type)
             {
-                num3 = this.setFraction(BillingPrice * (double)this._consumptionTaxTableData.税率);
+                totalTax = this.setFraction(BillingPrice * (double)this._consumptionTaxTableData.税率);
             }
-            this.txb_Amount_Hidde.Text = string.Format(StringFormat, num3);
+            this.txb_Amount_Hidde.Text = string.Format(StringFormat, totalTax);
             int tmpDiscount = 0;
             // Discount text that is not a whole number is treated as 0. The discount is subtracted
             // from the grand total only.
             if (!string.IsNullOrEmpty(this.tbx_Discount.Text))
             {
-                bool i = int.TryParse(this.tbx_Discount.Text, out tmpDiscount);
-                if (!i)
+                bool parsed = int.TryParse(this.tbx_Discount.Text, out tmpDiscount);
+                if (!parsed)
                 {
                     tmpDiscount = 0;
                 }
@@ -831,10 +830,10 @@ namespace SalesInput
 
             if (_UnitPriceType.UnitPriceTypeD == type)
             {
-                num2 = this.setFraction(BillingPrice + num3);
+                totalWithTax = this.setFraction(BillingPrice + totalTax);
             }
 
-            this.tbx_TotalAmount.Text = string.Format(StringFormat, num2 - tmpDiscount);
+            this.tbx_TotalAmount.Text = string.Format(StringFormat, totalWithTax - tmpDiscount);
         }
 
         /// <summary>

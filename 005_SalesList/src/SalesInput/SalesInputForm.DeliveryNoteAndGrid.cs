@@ -24,7 +24,7 @@ namespace SalesInput
         {
             string FileTemplateName = string.Empty;
             //出力ファイル名
-            string fileTemplateName = string.Empty;
+            string outputFileName = string.Empty;
 
             CultureInfo tempCultureInfo = null;
 
@@ -66,7 +66,7 @@ namespace SalesInput
                 // The file name is slip number, billing name, date, registration kind and send
                 // mark joined by underscores. This layout pairs EnCultureInfo with whole-number
                 // amounts.
-                fileTemplateName = string.Format("{0}_{1}_{2}_{3}_{4}.xls", tbx_SlipNum.Text, cmb_Billing.SelectedItem.Name, documentDate, SalesRep, IsSend);
+                outputFileName = string.Format("{0}_{1}_{2}_{3}_{4}.xls", tbx_SlipNum.Text, cmb_Billing.SelectedItem.Name, documentDate, SalesRep, IsSend);
             }
             else
             {
@@ -74,7 +74,7 @@ namespace SalesInput
                 tempCultureInfo = CommonConstantClass.DolCultureInfo;
                 // This layout uses DolCultureInfo with two-decimal amounts, and its file name ends
                 // in "English".
-                fileTemplateName = string.Format("{0}_{1}_{2}_{3}_{4}English.xls", tbx_SlipNum.Text, cmb_Billing.SelectedItem.Name, documentDate, SalesRep, IsSend);
+                outputFileName = string.Format("{0}_{1}_{2}_{3}_{4}English.xls", tbx_SlipNum.Text, cmb_Billing.SelectedItem.Name, documentDate, SalesRep, IsSend);
             }
 
 
@@ -91,7 +91,7 @@ namespace SalesInput
             string KikakuPath = string.Format(NETWORK_FILE_PATH
                                 , CommonProcessLib.CommonConstantClass.getTargetDateYear(CalenderDate), CalenderyYear, CalenderMonth);
             {
-                KikakuPath = KikakuPath + string.Format(@"\{0}", KikakuPath, fileTemplateName);
+                KikakuPath = KikakuPath + string.Format(@"\{0}", KikakuPath, outputFileName);
             }
             
             //設計部NASパスを使う場合のパス指定部分
@@ -103,13 +103,13 @@ namespace SalesInput
             if (Directory.Exists(InitParam.NAS.GeneralAffairsPath))
             {
                 Directory.CreateDirectory(KikakuPath);
-                KikakuPath = KikakuPath + string.Format(@"\{0}", fileTemplateName);
+                KikakuPath = KikakuPath + string.Format(@"\{0}", outputFileName);
             }
             else
             {
                 string CurrentPath = Directory.GetCurrentDirectory();
                 string LocalPath = string.Format("{0}{1}"
-                                    , CommonConstantClass.LOCAL_DIRECTORY_SLIP_PATH, fileTemplateName);
+                                    , CommonConstantClass.LOCAL_DIRECTORY_SLIP_PATH, outputFileName);
                 string LocalPath2 = string.Format(@"{0}\{1}"
                                     , CurrentPath, CommonConstantClass.LOCAL_DIRECTORY_SLIP_PATH);
                 // The constant is joined with no separator added, so it must carry its own leading
@@ -118,7 +118,7 @@ namespace SalesInput
 
                 string Message = InitParam.NAS.GeneralAffairsPath + "は存在しません" + "\n" +
                                                     "ファイル" + Environment.NewLine +
-                                                    fileTemplateName + "は" + LocalPath2 + "に出力しています";
+                                                    outputFileName + "は" + LocalPath2 + "に出力しています";
                 Message = string.Format(Message);
 
                 System.Windows.Forms.MessageBox.Show(Message, System.Windows.Forms.Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1);
@@ -441,8 +441,8 @@ namespace SalesInput
                     {
                         tempStr = CommonProcessLib.CommonConstantClass.ReplaceComma(tbx_TotalAmount.Text);
                     }
-                    xls.SetTextForRange(TotalAmount, TotalRow1st
-                        , TotalAmount, TotalRow1st, tempStr);
+                    xls.SetTextForRange(TotalAmountCol, TotalRow1st
+                        , TotalAmountCol, TotalRow1st, tempStr);
                 }
                 else
                 {
@@ -472,8 +472,8 @@ namespace SalesInput
                     {
                         tempStr = CommonProcessLib.CommonConstantClass.ReplaceComma(tbx_TotalAmount.Text);
                     }
-                    xls.SetTextForRange(TotalAmount, TotalRow2nd
-                        , TotalAmount, TotalRow2nd, tempStr);
+                    xls.SetTextForRange(TotalAmountCol, TotalRow2nd
+                        , TotalAmountCol, TotalRow2nd, tempStr);
                     
                 }
 
@@ -605,7 +605,7 @@ namespace SalesInput
 
             }
             // DR always has a row here, because a missing entry is added just above.
-            DataRow Row = (DataRow)DR[0];
+            DataRow Row = DR[0];
             grid[clm_Detail.Name, RowIndex].Value = Row["Value"];
         }
 
@@ -730,17 +730,17 @@ namespace SalesInput
             TextBox tbx;
             DataGridViewTextBoxCell grid_txb;
 
-            int charCount = 0;
+            int byteCount = 0;
             if (this.ActiveControl is DataGridViewTextBoxEditingControl)
             {
                 tbx = (DataGridViewTextBoxEditingControl)grid.FindForm().ActiveControl;
                 grid_txb = (DataGridViewTextBoxCell)grid.CurrentCell;
 
                 //バイト数で文字数をカウント
-                charCount = System.Text.Encoding.GetEncoding("Shift_JIS").GetByteCount(tbx.Text);
+                byteCount = System.Text.Encoding.GetEncoding("Shift_JIS").GetByteCount(tbx.Text);
 
                 //MaxLength を超えたら、超えた分を削除
-                if (charCount > grid_txb.MaxInputLength)
+                if (byteCount > grid_txb.MaxInputLength)
                 {
                     // Text over MaxInputLength bytes is cut back and the caret is moved to the
                     // end, so typing continues after the kept text.

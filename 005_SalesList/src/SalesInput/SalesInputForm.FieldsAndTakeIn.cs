@@ -111,7 +111,7 @@ namespace SalesInput
 
         private static int TotalTaxCol = 33;
         private static int AmountCol = 46;
-        private static int TotalAmount = 59;
+        private static int TotalAmountCol = 59;
         private static int AddressCol = 4;
         private static int DateCol = 36;
 
@@ -201,12 +201,12 @@ namespace SalesInput
 
                     // The memo column is optional in the source table. It is read only when
                     // present, and duplicates are removed with the same substring test as above.
-                    string englishColName = "売上連絡用メモ";
-                    if (row.Table.Columns.Contains(englishColName))
+                    string columnName = "売上連絡用メモ";
+                    if (row.Table.Columns.Contains(columnName))
                     {
-                        if (processMemo.IndexOf(row[englishColName].ToString()) == -1)
+                        if (processMemo.IndexOf(row[columnName].ToString()) == -1)
                         {
-                            processMemo += row[englishColName].ToString();
+                            processMemo += row[columnName].ToString();
                             processMemo += Environment.NewLine;
                         }
                     }
@@ -391,11 +391,11 @@ namespace SalesInput
 
                     addSalesListDatas.ProcessMoreName = row["工程詳細名"].ToString();
 
-                    string englishColName = "指示書no";
-                    if (row.Table.Columns.Contains(englishColName))
+                    string columnName = "指示書no";
+                    if (row.Table.Columns.Contains(columnName))
                     {
                         // Every line keeps its own instruction number.
-                        addSalesListDatas.InstructionsNo = row[englishColName].ToString();
+                        addSalesListDatas.InstructionsNo = row[columnName].ToString();
                     }
 
                     SalesListDatas.Add(addSalesListDatas);

@@ -34,12 +34,12 @@ namespace SalesInput
 
                 // 半角スペースの致命的な文字を検索
                 bool bl = false;
-                string _strWSP = txb_Memo.Text; ;
-                bl = CommonConstantClass.CheckCode(_strWSP, "メモ");
+                string checkedText = txb_Memo.Text; ;
+                bl = CommonConstantClass.CheckCode(checkedText, "メモ");
                 if (!bl)
                 {
                     txb_Memo.Focus();
-                    txb_Memo.Select(0, _strWSP.Length);
+                    txb_Memo.Select(0, checkedText.Length);
                     return;
                 }
                 for (int i = 0; i < grid.Rows.Count; i++)
@@ -48,8 +48,8 @@ namespace SalesInput
                     var _value = gr.Cells[clm_ModelName.Name].Value;
                     if (_value != null)
                     {
-                        _strWSP = _value.ToString();
-                        bl = CommonConstantClass.CheckCode(_strWSP, "品名・型式");
+                        checkedText = _value.ToString();
+                        bl = CommonConstantClass.CheckCode(checkedText, "品名・型式");
                         if (!bl)
                         {
                             grid.Focus();
@@ -559,13 +559,13 @@ namespace SalesInput
             // 指示書番号
             if (!String.IsNullOrEmpty(lbx_InstructionsNumber.Text))
             {
-                var a = lbx_InstructionsNumber.Text;
+                var instructionNumbers = lbx_InstructionsNumber.Text;
                 // Multi-line text becomes one comma-separated string, and TrimEnd drops commas
                 // left by trailing blank lines. Example: "A1", "A2" and a final newline give
                 // "A1,A2".
-                a = a.Replace(Environment.NewLine, ",");
-                a = a.TrimEnd(',');
-                _searchData.InstructionsNum = a;
+                instructionNumbers = instructionNumbers.Replace(Environment.NewLine, ",");
+                instructionNumbers = instructionNumbers.TrimEnd(',');
+                _searchData.InstructionsNum = instructionNumbers;
             }
 
             // 伝票番号
@@ -574,10 +574,10 @@ namespace SalesInput
             // 見積番号
             if (!String.IsNullOrEmpty(tbx_EstimateNum.Text))
             {
-                var b = tbx_EstimateNum.Text;
-                b = b.Replace(Environment.NewLine, ",");
-                b = b.TrimEnd(',');
-                _searchData.EstimatedNum = b;
+                var estimateNumbers = tbx_EstimateNum.Text;
+                estimateNumbers = estimateNumbers.Replace(Environment.NewLine, ",");
+                estimateNumbers = estimateNumbers.TrimEnd(',');
+                _searchData.EstimatedNum = estimateNumbers;
             }
 
             // 請求先
@@ -587,8 +587,8 @@ namespace SalesInput
             _searchData.Customer = cmb_CustomerName.SelectedItem._Code;
 
             // 営業担当CD
-            CommonControlsLib.Controls.CustomComboBoxItemType _title = cmb_Sales.SelectedItem;
-            _searchData.SalesRepresentative = _title.Id;
+            CommonControlsLib.Controls.CustomComboBoxItemType selectedItem = cmb_Sales.SelectedItem;
+            _searchData.SalesRepresentative = selectedItem.Id;
 
             // 伝票作成日付
             _searchData.DocumentDate = dtp_DocumentDate.Value;
@@ -606,8 +606,8 @@ namespace SalesInput
             if (cmb_TaxCategory.Enabled)
             {
                 // A disabled tax category combo stores an empty string, not the last selection.
-                _title = cmb_TaxCategory.SelectedItem;
-                _searchData.TaxCategory = _title.Id;
+                selectedItem = cmb_TaxCategory.SelectedItem;
+                _searchData.TaxCategory = selectedItem.Id;
             } 
             else
             {
@@ -863,10 +863,10 @@ namespace SalesInput
             }
 
             // 課税方法を取得
-            CommonControlsLib.Controls.CustomComboBoxItemType UnitData = cmb_TaxationMethod.SelectedItem;
+            CommonControlsLib.Controls.CustomComboBoxItemType taxationMethod = cmb_TaxationMethod.SelectedItem;
             double? _wUnitPrice;
             // 外税 非課税
-            if (UnitData != null && UnitData.Id.Equals("1"))
+            if (taxationMethod != null && taxationMethod.Id.Equals("1"))
             {
                 _wUnitPrice = data.UnitPriceTax;
             } else

@@ -425,8 +425,8 @@ namespace SalesInput
                 cms_gridMenu.Opened += cms_gridMenu_Opened;
 
                 // コンテキストメニュー
-                cms_gridMenu.Items[0].Click += DailyReportDataGridViewControl_CopyClick;
-                cms_gridMenu.Items[1].Click += DailyReportDataGridViewControl_PasteClick;
+                cms_gridMenu.Items[0].Click += cms_gridMenu_CopyClick;
+                cms_gridMenu.Items[1].Click += cms_gridMenu_PasteClick;
                 setGridmenu();
 
                 // SetGridMember fills _DetailDatas, which the loop below uses through Find. Moving
@@ -878,7 +878,7 @@ namespace SalesInput
         /// </summary>
         /// <param name="sender"></param>
         /// <param name="e"></param>
-        private void DailyReportDataGridViewControl_PasteClick(object sender, EventArgs e)
+        private void cms_gridMenu_PasteClick(object sender, EventArgs e)
         {
             try
             {
@@ -959,7 +959,7 @@ namespace SalesInput
         /// </summary>
         /// <param name="sender"></param>
         /// <param name="e"></param>
-        private void DailyReportDataGridViewControl_CopyClick(object sender, EventArgs e)
+        private void cms_gridMenu_CopyClick(object sender, EventArgs e)
         {
             try
             {

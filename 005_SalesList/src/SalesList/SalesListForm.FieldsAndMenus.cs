@@ -127,7 +127,7 @@ namespace SalesList
         /// <summary>
         /// 納品書発行データ合計金額部分の列番号
         /// </summary>
-        private static int TotalAmount = 66;
+        private static int TotalAmountCol = 66;
         
         /// <summary>
         /// 納品書発行データ値引き部分の行番号1stページ

@@ -636,7 +636,7 @@ namespace SalesList
                         excelObj.SetTextForRange(AmountCol, TotalRow1st, AmountCol, TotalRow1st, logCsvStr);
                     }
                     logCsvStr = CommonConstantClass.ReplaceComma(sumTaxIncluded);
-                    excelObj.SetTextForRange(TotalAmount, TotalRow1st, TotalAmount, TotalRow1st, logCsvStr);
+                    excelObj.SetTextForRange(TotalAmountCol, TotalRow1st, TotalAmountCol, TotalRow1st, logCsvStr);
                     wordingCol = taxWordingColIndex;
                     candidateRow = taxWording1stRowIndex;
                 }
@@ -650,7 +650,7 @@ namespace SalesList
                         excelObj.SetTextForRange(AmountCol, TotalRow2nd, AmountCol, TotalRow2nd, logCsvStr);
                     }
                     logCsvStr = CommonConstantClass.ReplaceComma(sumTaxIncluded);
-                    excelObj.SetTextForRange(TotalAmount, TotalRow2nd, TotalAmount, TotalRow2nd, logCsvStr);
+                    excelObj.SetTextForRange(TotalAmountCol, TotalRow2nd, TotalAmountCol, TotalRow2nd, logCsvStr);
                     wordingCol = taxWordingColIndex;
                     candidateRow = taxWording2ndRowIndex;
                 }
