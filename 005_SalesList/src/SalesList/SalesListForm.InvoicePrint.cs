@@ -319,7 +319,7 @@ namespace SalesList
                 double totalPriceAmount = 0;
                 double totalTaxAmount = 0;
                 long tempTotalTaxAmount = 0;
-                string logCsvStr = string.Empty;
+                string cellText = string.Empty;
                 //新伝票の作成
                 SalesListDatas tempSalesData = null;
                 // Keyed by SlipNum, so a slip number that appears twice among the checked entries
@@ -444,8 +444,8 @@ namespace SalesList
                                     tempTex = CommonConstantClass.getFraction(tempTex, salesData.Fraction);
                                     //'非課税の場合、金額をそのまま金額に入れて税は'0'にして合計金額を出す
                                     double tempUnitPrice = CommonConstantClass.getFraction(unitPrice, salesData.Fraction);
-                                    int temptempQuantity = (int)tempUnitPrice;
-                                    price = salesData.Quantity * temptempQuantity;
+                                    int roundedUnitPrice = (int)tempUnitPrice;
+                                    price = salesData.Quantity * roundedUnitPrice;
                                     totalPriceAmount += price;
                                     tempTotalTaxAmount += (int)price;
                                 }
@@ -548,11 +548,11 @@ namespace SalesList
                     bool isZeiritsuEqual = true;
                     for (int index = 0; index < checkedSalesList.Count; index++)
                     {
-                        SalesListDatas temp1 = checkedSalesList[index];
+                        SalesListDatas slipA = checkedSalesList[index];
                         for (int index2 = 0; index2 < checkedSalesList.Count; index2++)
                         {
-                            SalesListDatas temp2 = checkedSalesList[index2];
-                            if (temp1._consumptionTaxTableData.税率 != temp2._consumptionTaxTableData.税率)
+                            SalesListDatas slipB = checkedSalesList[index2];
+                            if (slipA._consumptionTaxTableData.税率 != slipB._consumptionTaxTableData.税率)
                             {
                                 isZeiritsuEqual = false;
                                 break;
@@ -594,20 +594,20 @@ namespace SalesList
                         }
                     }
                 }
-                string totalTaxStr = string.Empty;
-                string totalTaxMoneyStr = string.Empty;
+                string subtotalStr = string.Empty;
+                string taxStr = string.Empty;
                 string sumTaxIncluded = string.Empty;    //sumMoney
                 // taxationMethod holds the last printed slip's value, which is the same for all
                 // slips. For methods 2 and 3 the subtotal and tax cells show a dash.
                 if (taxationMethod == 2 || taxationMethod == 3)
                 {
-                    totalTaxStr = "－";
-                    totalTaxMoneyStr = "－";
+                    subtotalStr = "－";
+                    taxStr = "－";
                 }
                 else
                 {
-                    totalTaxStr = totalPriceAmount.ToString("C0", culture);
-                    totalTaxMoneyStr = totalTaxAmount.ToString("C0", culture);
+                    subtotalStr = totalPriceAmount.ToString("C0", culture);
+                    taxStr = totalTaxAmount.ToString("C0", culture);
                 }
                 //金額
                 if (checkedSalesList[0].CurrencyFlag == 0)
@@ -629,14 +629,14 @@ namespace SalesList
                 {
                     if (checkedSalesList[0].CurrencyFlag == 0)
                     {
-                        logCsvStr = CommonConstantClass.ReplaceComma(totalTaxStr);
+                        cellText = CommonConstantClass.ReplaceComma(subtotalStr);
 
-                        excelObj.SetTextForRange(TotalTaxCol, TotalRow1st, TotalTaxCol, TotalRow1st, logCsvStr);
-                        logCsvStr = CommonConstantClass.ReplaceComma(totalTaxMoneyStr);
-                        excelObj.SetTextForRange(AmountCol, TotalRow1st, AmountCol, TotalRow1st, logCsvStr);
+                        excelObj.SetTextForRange(TotalTaxCol, TotalRow1st, TotalTaxCol, TotalRow1st, cellText);
+                        cellText = CommonConstantClass.ReplaceComma(taxStr);
+                        excelObj.SetTextForRange(AmountCol, TotalRow1st, AmountCol, TotalRow1st, cellText);
                     }
-                    logCsvStr = CommonConstantClass.ReplaceComma(sumTaxIncluded);
-                    excelObj.SetTextForRange(TotalAmountCol, TotalRow1st, TotalAmountCol, TotalRow1st, logCsvStr);
+                    cellText = CommonConstantClass.ReplaceComma(sumTaxIncluded);
+                    excelObj.SetTextForRange(TotalAmountCol, TotalRow1st, TotalAmountCol, TotalRow1st, cellText);
                     wordingCol = taxWordingColIndex;
                     candidateRow = taxWording1stRowIndex;
                 }
@@ -644,13 +644,13 @@ namespace SalesList
                 {
                     if (checkedSalesList[0].CurrencyFlag == 0)
                     {
-                        logCsvStr = CommonConstantClass.ReplaceComma(totalTaxStr);
-                        excelObj.SetTextForRange(TotalTaxCol, TotalRow2nd, TotalTaxCol, TotalRow2nd, logCsvStr);
-                        logCsvStr = CommonConstantClass.ReplaceComma(totalTaxMoneyStr);
-                        excelObj.SetTextForRange(AmountCol, TotalRow2nd, AmountCol, TotalRow2nd, logCsvStr);
+                        cellText = CommonConstantClass.ReplaceComma(subtotalStr);
+                        excelObj.SetTextForRange(TotalTaxCol, TotalRow2nd, TotalTaxCol, TotalRow2nd, cellText);
+                        cellText = CommonConstantClass.ReplaceComma(taxStr);
+                        excelObj.SetTextForRange(AmountCol, TotalRow2nd, AmountCol, TotalRow2nd, cellText);
                     }
-                    logCsvStr = CommonConstantClass.ReplaceComma(sumTaxIncluded);
-                    excelObj.SetTextForRange(TotalAmountCol, TotalRow2nd, TotalAmountCol, TotalRow2nd, logCsvStr);
+                    cellText = CommonConstantClass.ReplaceComma(sumTaxIncluded);
+                    excelObj.SetTextForRange(TotalAmountCol, TotalRow2nd, TotalAmountCol, TotalRow2nd, cellText);
                     wordingCol = taxWordingColIndex;
                     candidateRow = taxWording2ndRowIndex;
                 }
@@ -665,7 +665,7 @@ namespace SalesList
                 // start of this method and must have been filled by a helper before this point, or
                 // this line throws.
                 excelObj.ActivateSheet(1);
-                string logStr = string.Format("{0}", _billingMasterData.PostCode);
+                string postCode = string.Format("{0}", _billingMasterData.PostCode);
                 int templateRow = 2;
                 // Yen layout is postcode, address lines, then name with honorific. Dollar layout
                 // is name, address lines, postcode, then country. An empty Address2 adds no row,
@@ -673,7 +673,7 @@ namespace SalesList
                 if (checkedSalesList[0].CurrencyFlag == 0)
                 {
                     //住所欄
-                    excelObj.SetTextForRange(AddressCol, templateRow, AddressCol, templateRow, logStr);
+                    excelObj.SetTextForRange(AddressCol, templateRow, AddressCol, templateRow, postCode);
                     templateRow++;
                     excelObj.SetTextForRange(AddressCol, templateRow, AddressCol, templateRow, _billingMasterData.Address1);
                     //'２行目を使用していない顧客対策
@@ -713,7 +713,7 @@ namespace SalesList
                         excelObj.SetTextForRange(AddressCol, templateRow, AddressCol, templateRow, _billingMasterData.Address2);
                     }
                     // The leading apostrophe makes Excel keep the postcode as text.
-                    string tempstr = string.Format("'{0}", logStr);
+                    string tempstr = string.Format("'{0}", postCode);
                     templateRow++;
                     excelObj.SetTextForRange(AddressCol, templateRow, AddressCol, templateRow, tempstr);
                     templateRow++;
@@ -749,24 +749,24 @@ namespace SalesList
                 {
                     if (taxationMethod == 2)
                     {
-                        logCsvStr = CommonConstantClass.ReplaceComma((totalPriceAmount + totalTaxAmount).ToString("C0", culture));
-                        excelObj.SetTextForRange(TitleAmountCol, 13, TitleAmountCol, 13, logCsvStr);
+                        cellText = CommonConstantClass.ReplaceComma((totalPriceAmount + totalTaxAmount).ToString("C0", culture));
+                        excelObj.SetTextForRange(TitleAmountCol, 13, TitleAmountCol, 13, cellText);
                         excelObj.SetTextForRange(TitleTaxCol, 13, TitleTaxCol, 13, "-");
                     }
                     else
                     {
-                        logCsvStr = CommonConstantClass.ReplaceComma(totalPriceAmount, "C0");
-                        excelObj.SetTextForRange(TitleAmountCol, 13, TitleAmountCol, 13, logCsvStr);
-                        logCsvStr = CommonConstantClass.ReplaceComma(totalTaxAmount.ToString("C0", culture));
-                        excelObj.SetTextForRange(TitleTaxCol, 13, TitleTaxCol, 13, logCsvStr);
+                        cellText = CommonConstantClass.ReplaceComma(totalPriceAmount, "C0");
+                        excelObj.SetTextForRange(TitleAmountCol, 13, TitleAmountCol, 13, cellText);
+                        cellText = CommonConstantClass.ReplaceComma(totalTaxAmount.ToString("C0", culture));
+                        excelObj.SetTextForRange(TitleTaxCol, 13, TitleTaxCol, 13, cellText);
                     }
-                    logCsvStr = CommonConstantClass.ReplaceComma((totalPriceAmount + totalTaxAmount + SubTotalAmount).ToString("C0", culture));
-                    excelObj.SetTextForRange(TitleClaimCol, 13, TitleClaimCol, 13, logCsvStr);
+                    cellText = CommonConstantClass.ReplaceComma((totalPriceAmount + totalTaxAmount + SubTotalAmount).ToString("C0", culture));
+                    excelObj.SetTextForRange(TitleClaimCol, 13, TitleClaimCol, 13, cellText);
                 }
                 else
                 {
-                    logCsvStr = CommonConstantClass.ReplaceComma((totalPriceAmount + totalTaxAmount + SubTotalAmount).ToString("C2", culture));
-                    excelObj.SetTextForRange(TitleAmountCol, 13, TitleAmountCol, 13, logCsvStr);
+                    cellText = CommonConstantClass.ReplaceComma((totalPriceAmount + totalTaxAmount + SubTotalAmount).ToString("C2", culture));
+                    excelObj.SetTextForRange(TitleAmountCol, 13, TitleAmountCol, 13, cellText);
                 }
 
                 // Deletes the copy source sheet from the template. All pages must have been copied

@@ -403,17 +403,17 @@ namespace SalesList
                     //納品書
                     foreach (DataRow row in rows1)
                     {
-                        String customer = string.Empty;
+                        String registrationKind = string.Empty;
                         String customerName = row["請求先名"].ToString();
                         int slipNum = (int)row["伝票番号"];
                         int registStatus = (int)row["登録状態"];
                         if (registStatus == 1)
                         {
-                            customer = "原価登録";
+                            registrationKind = "原価登録";
                         }
                         else
                         {
-                            customer = "お客様登録";
+                            registrationKind = "お客様登録";
                         }
 
                         int sendStatus = (int)row["送付状態"];
@@ -429,7 +429,7 @@ namespace SalesList
 
                         DateTime salesDate = (DateTime)row["伝票日付"];
                         // 納品書
-                        String delFileName = string.Format("{0}_{1}_{2}_{3}_{4}.xls", slipNum, customerName, salesDate.ToString("yyyyMMdd"), customer, sendMail);
+                        String delFileName = string.Format("{0}_{1}_{2}_{3}_{4}.xls", slipNum, customerName, salesDate.ToString("yyyyMMdd"), registrationKind, sendMail);
 
                         /*フォルダ検索対象パス */
                         String targetPath = CommonClassLib.Globals.InitParam.NAS.GeneralAffairsPath;
@@ -445,9 +445,9 @@ namespace SalesList
                             if (delFileFullPath != null && delFileFullPath.Length > 0)
                             {
                                 // リネーム
-                                string renameBefore = string.Format("【削除_{0} {1}】{2}", DateTime.Now.ToString("yyMMdd"), DateTime.Now.ToString("HHmmss"), delFileName);
-                                string renameAfter = string.Format(@"{0}\{1}", Path.GetDirectoryName(delFileFullPath[0]), renameBefore);
-                                File.Move(delFileFullPath[0], renameAfter);
+                                string deletedFileName = string.Format("【削除_{0} {1}】{2}", DateTime.Now.ToString("yyMMdd"), DateTime.Now.ToString("HHmmss"), delFileName);
+                                string deletedFilePath = string.Format(@"{0}\{1}", Path.GetDirectoryName(delFileFullPath[0]), deletedFileName);
+                                File.Move(delFileFullPath[0], deletedFilePath);
                             }
                         }
 

@@ -74,9 +74,9 @@ namespace SalesList
                     // null.
                     if (row["為替レート"] != null && !string.IsNullOrEmpty(row["為替レート"].ToString()))
                     {
-                        double rateddd = 0;
-                        double.TryParse(row["為替レート"].ToString(), out rateddd);
-                        datas.ExchangeRate = rateddd;
+                        double exchangeRate = 0;
+                        double.TryParse(row["為替レート"].ToString(), out exchangeRate);
+                        datas.ExchangeRate = exchangeRate;
                     }
                     else
                     {
@@ -144,9 +144,9 @@ namespace SalesList
                     int.TryParse(row["通貨フラグ"].ToString(), out datas.CurrencyFlag);
                     if (row["為替レート"] != null && !string.IsNullOrEmpty(row["為替レート"].ToString()))
                     {
-                        double rateddd = 0;
-                        double.TryParse(row["為替レート"].ToString(), out rateddd);
-                        datas.ExchangeRate = rateddd;
+                        double exchangeRate = 0;
+                        double.TryParse(row["為替レート"].ToString(), out exchangeRate);
+                        datas.ExchangeRate = exchangeRate;
                     }
                     else
                     {
@@ -639,8 +639,8 @@ namespace SalesList
                     // Moves the date to the last day of its month. For example, day 15 of a 30-day
                     // month becomes day 30.
                     DateTime dateTimeDocument = dtp_EndDocumentDate.Value.Value;
-                    int month = DateTime.DaysInMonth(dateTimeDocument.Year, dateTimeDocument.Month);
-                    dateTimeDocument = new DateTime(dateTimeDocument.Year, dateTimeDocument.Month, month);
+                    int lastDay = DateTime.DaysInMonth(dateTimeDocument.Year, dateTimeDocument.Month);
+                    dateTimeDocument = new DateTime(dateTimeDocument.Year, dateTimeDocument.Month, lastDay);
                     // With JapaneseCalendar, yy gives the era year, and the letter of that date's
                     // era is then added in front of it.
                     string torihikiDate = dateTimeDocument.ToString("yy/MM/dd", jaJPCultureInfo);
@@ -649,7 +649,7 @@ namespace SalesList
                     string kanjoName = datas.data[0].BillingName;
                     kanjoName = CommonConstantClass.changeAbbreviation(kanjoName);
                     string taxName = string.Empty;
-                    Int64 Key = 0;
+                    Int64 amount = 0;
                     // Taxation method 3 is exported as non-taxable sales using the pre-tax total
                     // in the chosen currency. Every other method uses the tax-included total. Each
                     // total is truncated to int before it is added.
@@ -658,17 +658,17 @@ namespace SalesList
                         taxName = "非課税売上";
                         if (rbn_CurrencyEn.Checked)
                         {
-                            Key = (int)datas.getTotalUnitPrice();
+                            amount = (int)datas.getTotalUnitPrice();
                         }
                         else if (rbn_CurrencyDol.Checked)
                         {
-                            Key = (int)datas.getTotalUnitPriceDol();
+                            amount = (int)datas.getTotalUnitPriceDol();
                         }
                     }
                     else
                     {
                         taxName = "課税売上込";
-                        Key = (int)datas.getTotalUnitPriceForTax();
+                        amount = (int)datas.getTotalUnitPriceForTax();
                     }
 
                     // A matching pair reuses its journal line, so the line keeps the slip number,
@@ -712,7 +712,7 @@ namespace SalesList
                     }
                     // Credit is copied from the running debit after each addition, so every line
                     // stays balanced.
-                    outKeyData.借方金額 += Key;
+                    outKeyData.借方金額 += amount;
                     outKeyData.貸方金額 = outKeyData.借方金額;
                 }
                 createYAYOIKAIKEIFile(saveFileName, exportDatas);
