@@ -248,8 +248,8 @@ namespace ProcessDirective
                             DataTable dt = (DataTable)dgvcb.DataSource;
                             // データが含まれているかのチェック
                             bool wIsContains = false;
-                            // 含まれているインデックス
-                            object wContainsIndex = 0;
+                            // 含まれている項目のID
+                            object wContainsID = 0;
                             // 設定されている最大値
                             Int32 wMaxID = 0;
 
@@ -272,10 +272,10 @@ namespace ProcessDirective
                                         wIsContains = true;
                                         
                                         // 同アイテム名の項目が存在した場合
-                                        wContainsIndex = System.Convert.ToInt32(dt.Rows[i].ItemArray[0]);
+                                        wContainsID = System.Convert.ToInt32(dt.Rows[i].ItemArray[0]);
                                         // On a match the found ID replaces the running maximum, so
                                         // the cell below gets the matching row's ID, not the max.
-                                        wMaxID = System.Convert.ToInt32(wContainsIndex);
+                                        wMaxID = System.Convert.ToInt32(wContainsID);
                                         // 一度見つかればそこで終える
                                         break;
                                     }

@@ -496,7 +496,7 @@ namespace ProcessDirective
                 // グリッドにデータ設定処理
                 this.setDataGrid(progressData);
                 // Sorting by the rank column puts the most urgent rows at the top.
-                this.dgvProgress.Sort(this.dgvProgress.Columns[0], ListSortDirection.Ascending);
+                this.dgvProgress.Sort(this.dgvProgress.Columns[(int)RowIndex.重要], ListSortDirection.Ascending);
             }
             catch (Exception ex)
             {
@@ -645,12 +645,12 @@ namespace ProcessDirective
                         bool chechData = false;
                         foreach (DataRow itemRow in accRow)
                         {
-                            string deliveryFinishDay = itemRow["作業終了日"].ToString();
-                            string workEndDay = itemRow["納入終了日"].ToString();
+                            string workEndDay = itemRow["作業終了日"].ToString();
+                            string deliveryEndDay = itemRow["納入終了日"].ToString();
 
                             // Any member lacking either date leaves the group open. A group with
                             // no rows also leaves the flag false.
-                            if (string.IsNullOrEmpty(deliveryFinishDay) || string.IsNullOrEmpty(workEndDay))
+                            if (string.IsNullOrEmpty(workEndDay) || string.IsNullOrEmpty(deliveryEndDay))
                             {
                                 chechData = false;
                                 break;
@@ -783,7 +783,7 @@ namespace ProcessDirective
                 // shows only if a record is returned.
                 if (rowData.担当者ID.HasValue)
                 {
-                    psnInCharge = (int)rowData.担当者ID.Value;
+                    psnInCharge = rowData.担当者ID.Value;
                 }
                 ClientPersonInChargeData psnInChargeData = CommonProcessLib.Process.ClientPersonInCharge.GetCIPDatas(rowData.顧客ID.GetValueOrDefault(), psnInCharge);
 
@@ -793,7 +793,7 @@ namespace ProcessDirective
                 rowObjects[(int)RowIndex.指示書NO] = rowData.指示書NO;
                 if (rowData.顧客ID.HasValue)
                 {
-                    var clientData = CommonProcessLib.Process.Client.GetData((int)rowData.顧客ID.Value);
+                    var clientData = CommonProcessLib.Process.Client.GetData(rowData.顧客ID.Value);
                     顧客マスターTableDataSetType 顧客 = clientData.Get顧客();
                     if (顧客 != null)
                     {
@@ -879,7 +879,7 @@ namespace ProcessDirective
                     // Business days between the calendar window and the delivery date; negative
                     // once the date is past. The date is first cut to its day part and re-parsed,
                     // so any time of day on 最終納入日 does not shift the count.
-                    leaveDays = (int)CommonConstantClass.GetBusinessdayLeave(calendarData, DateTime.Parse(prcDrctvCmn.getWithoutTimeDate(rowData.最終納入日.Value)));
+                    leaveDays = CommonConstantClass.GetBusinessdayLeave(calendarData, DateTime.Parse(prcDrctvCmn.getWithoutTimeDate(rowData.最終納入日.Value)));
 
                     bkColor = Color.White;
                     forColor = Color.Black;
@@ -952,7 +952,7 @@ namespace ProcessDirective
                 // Column 0 holds the rank letter, and Load sorts on it ascending, so A rows come
                 // first, then B, C and E. The letters must keep that alphabetical order for the
                 // ranking to hold.
-                dgvProgress.Rows[crnt].Cells[0].Value = rank;
+                dgvProgress.Rows[crnt].Cells[(int)RowIndex.重要].Value = rank;
 
             }
         }
