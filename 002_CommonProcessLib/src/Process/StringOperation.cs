@@ -131,8 +131,9 @@ namespace CommonProcessLib.Process
             byte[] tmp = encoding.GetBytes(target);
 
             // Takes the last ByteSize bytes. Example: ("abcde", 2) reads index 3 for 2 bytes and
-            // gives "de".
-            return encoding.GetString(tmp, tmp.Length - Math.Min(ByteSize, tmp.Length), Math.Min(ByteSize, tmp.Length));
+            // gives "de"; a shorter text is returned whole.
+            int size = Math.Min(ByteSize, tmp.Length);
+            return encoding.GetString(tmp, tmp.Length - size, size);
         }
 
         /// <summary>
