@@ -210,6 +210,42 @@ namespace SalesList.Tests
         }
 
         [Fact]
+        public void ANewInstructionNumberTypedIntoASavedSlipLeavesTheNextSlipsSalesMasterAlone()
+        {
+            TestSupport.Sql("DELETE FROM 業務マスター WHERE 業務id = 5102; INSERT INTO 業務マスター (業務id, 指示書no, 見積書no, 顧客id) VALUES (5102, 'S5A02', 'Q5A-01', 1)");
+            var slips = new List<int>();
+            for (int i = 0; i < 2; i++)
+            {
+                using (var form = Open())
+                {
+                    TakeIn(form, "lbx_InstructionsNumber", "btn_InstructionsNumber_Click", "S5A01");
+                    Assert.Contains("登録が完了しました", Register(form, false));
+                    slips.Add(Slip(form));
+                }
+            }
+            // the first slip opened again as 売上一覧's 編集 opens it, a line of S5A02 typed below its two lines, then 登録
+            using (var form = new SalesInputForm())
+            {
+                string[] columns = { "clm_Detail", "clm_InstructionsNumber", "clm_ModelName", "clm_Quantity", "clm_Unit", "clm_UnitPrice" };
+                string[] line = { "設計", "S5A02", "図面", "1", "式", "500" };
+                TestSupport.Answering(() => form.ShowDialog(slips[0]), f =>
+                {
+                    if (f != form) f.DialogResult = TestSupport.Get<string>(f, "msgbox_text") == "納品書を出力しますか？" ? DialogResult.No : DialogResult.Yes;
+                    else
+                    {
+                        for (int col = 0; col < columns.Length; col++) Type(form, 2, columns[col], line[col]);
+                        Register(form, false);
+                    }
+                });
+            }
+
+            Func<int, string[]> groups = slip => TestSupport.Sql("SELECT 業務id, count(*) FROM 売上マスター JOIN 売上詳細マスター USING (売上id) WHERE 伝票番号 = " + slip +
+                " GROUP BY 業務id ORDER BY 業務id").Rows.Cast<DataRow>().Select(r => string.Join("|", r.ItemArray)).ToArray();
+            Assert.Equal(new[] { "5101|2", "5102|1" }, groups(slips[0]));
+            Assert.Equal(new[] { "5101|2" }, groups(slips[1]));
+        }
+
+        [Fact]
         public void DollarSlipWritesTheEnglishDeliveryNoteLocallyWhenTheNasIsMissing()
         {
             Globals.InitParam.NAS.GeneralAffairsPath = ".\\nas\\NoShare5A";

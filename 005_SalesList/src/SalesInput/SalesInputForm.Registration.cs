@@ -192,20 +192,22 @@ namespace SalesInput
 
 
                             // 売上マスターに登録するデータをセットする
+                            int _wSalesId;
                             if (item.EarningsID.HasValue)
                             {
                                 // An existing sales id is reused so the delete-then-insert below
                                 // replaces that master row instead of adding a second one.
-                                // _intSalesId now holds that value, and the next new group
-                                // increments from it, not from the table maximum.
-                                _intSalesId = item.EarningsID.Value;
+                                // _intSalesId is left as it is, so the next new group still
+                                // increments from the table maximum.
+                                _wSalesId = item.EarningsID.Value;
                             }
                             else {
                                 _intSalesId++;
+                                _wSalesId = _intSalesId;
                             }
                             // 売上ID
                             var _intEmployee = Int32.Parse(commandLineArgs[1].ToString());
-                            _masterData.売上id = _intSalesId;
+                            _masterData.売上id = _wSalesId;
                             // 業務ID
                             _masterData.業務id = (Int32)Business["業務id"];
                             // 業務詳細ID・・・ 詳細情報設定の次にくるのだが0設定
