@@ -56,7 +56,11 @@ Namespace Accessor.Csv
                             arrCells.Add(String.Empty)
                         Else
                             ' CStr gives the value's default text form, so Integer 7 becomes "7".
-                            arrCells.Add(CStr(oValue))
+                            Dim sValue As String = CStr(oValue)
+                            If sValue.IndexOf(","c) >= 0 OrElse sValue.IndexOf(""""c) >= 0 Then
+                                sValue = """" & sValue.Replace("""", """""") & """"
+                            End If
+                            arrCells.Add(sValue)
                         End If
                     Next
 
