@@ -33,9 +33,11 @@ Namespace Accessor.Csv
                         .Columns.Clear()
 
                         Dim col As String = Nothing
-                        For Each col In csCellValues
-                            .Columns.Add(New System.Data.DataColumn(col))
-                        Next
+                        If Not IsNothing(csCellValues) Then
+                            For Each col In csCellValues
+                                .Columns.Add(New System.Data.DataColumn(col))
+                            Next
+                        End If
 
                     End With
 
