@@ -125,8 +125,8 @@ Public MustInherit Class DbTableAccessor(Of T As ITableDataSet)
                 For i = 0 To paraArray.Length - 1
                     Dim para As KeyParamType = paraArray(i)
                     ' For IN, para.value goes into the statement text unchanged, so it must
-                    ' already be a comma-separated list of SQL literals. The key still takes a
-                    ' position and is still added to the parameter list below.
+                    ' already be a comma-separated list of SQL literals. In named style the key
+                    ' still takes a position and is still added to the parameter list below.
                     If para.conditionPattern = KeyParamType.ConditionPatterns._IN Then
                         sql.AppendFormat(" AND ""{0}"" in ({1})", para.keyField.Name, para.value)
                     ElseIf para.conditionPattern = KeyParamType.ConditionPatterns._ISNULL Then
@@ -185,9 +185,11 @@ Public MustInherit Class DbTableAccessor(Of T As ITableDataSet)
             Dim parameters As New List(Of FieldValueType)
             '　キーパラメータから生成する
             If keyParameters IsNot Nothing Then
-                ' One entry per key in list order, IN and NULL-test keys included, so positions
-                ' stay aligned with the placeholder numbers.
+                ' Named style: one entry per key in list order, IN and NULL-test keys included, so
+                ' positions stay aligned with the placeholder numbers. Positional style skips keys
+                ' that write no marker.
                 For Each p In keyParameters
+                    If _placeHolder = "?" AndAlso (p.conditionPattern = KeyParamType.ConditionPatterns._IN OrElse p.conditionPattern = KeyParamType.ConditionPatterns._ISNULL OrElse p.conditionPattern = KeyParamType.ConditionPatterns._ISNOTNULL) Then Continue For
                     parameters.Add(New FieldValueType(p.keyField, p.value))
                 Next
             End If
@@ -399,6 +401,10 @@ Public MustInherit Class DbTableAccessor(Of T As ITableDataSet)
                     Dim para As KeyParamType = paraArray(i)
                     If para.conditionPattern = KeyParamType.ConditionPatterns._IN Then
                         sql.AppendFormat(" AND ""{0}"" in ({1})", para.keyField.Name, para.value)
+                    ElseIf para.conditionPattern = KeyParamType.ConditionPatterns._ISNULL Then
+                        sql.AppendFormat(" AND ""{0}"" is NULL", para.keyField.Name)
+                    ElseIf para.conditionPattern = KeyParamType.ConditionPatterns._ISNOTNULL Then
+                        sql.AppendFormat(" AND ""{0}"" is not NULL", para.keyField.Name)
                     Else
                         'パターン条件に応じたパラメータ設定
                         valueString = " "
@@ -444,6 +450,7 @@ Public MustInherit Class DbTableAccessor(Of T As ITableDataSet)
             '　keyField
             If keyParameters IsNot Nothing Then
                 For Each p In keyParameters
+                    If _placeHolder = "?" AndAlso (p.conditionPattern = KeyParamType.ConditionPatterns._IN OrElse p.conditionPattern = KeyParamType.ConditionPatterns._ISNULL OrElse p.conditionPattern = KeyParamType.ConditionPatterns._ISNOTNULL) Then Continue For
                     parameters.Add(New FieldValueType(p.keyField, p.value))
                 Next
             End If
@@ -494,6 +501,10 @@ Public MustInherit Class DbTableAccessor(Of T As ITableDataSet)
                     Dim para As KeyParamType = paraArray(i)
                     If para.conditionPattern = KeyParamType.ConditionPatterns._IN Then
                         sql.AppendFormat(" AND ""{0}"" in ({1})", para.keyField.Name, para.value)
+                    ElseIf para.conditionPattern = KeyParamType.ConditionPatterns._ISNULL Then
+                        sql.AppendFormat(" AND ""{0}"" is NULL", para.keyField.Name)
+                    ElseIf para.conditionPattern = KeyParamType.ConditionPatterns._ISNOTNULL Then
+                        sql.AppendFormat(" AND ""{0}"" is not NULL", para.keyField.Name)
                     Else
                         'パターン条件に応じたパラメータ設定
                         valueString = " "
@@ -522,6 +533,7 @@ Public MustInherit Class DbTableAccessor(Of T As ITableDataSet)
             '　キーパラメータから生成する
             If keyParameters IsNot Nothing Then
                 For Each p In keyParameters
+                    If _placeHolder = "?" AndAlso (p.conditionPattern = KeyParamType.ConditionPatterns._IN OrElse p.conditionPattern = KeyParamType.ConditionPatterns._ISNULL OrElse p.conditionPattern = KeyParamType.ConditionPatterns._ISNOTNULL) Then Continue For
                     parameters.Add(New FieldValueType(p.keyField, p.value))
                 Next
             End If
