@@ -88,7 +88,7 @@ Namespace Accessor.Db
             For count = 0 To vals.Length - 1
                 Dim vo As FieldValueType = vals(count)
                 Dim param As String = String.Format("{0}{1}", "parameter", count)
-                Dim type As Data.DbType
+                Dim type As Data.DbType = Data.DbType.AnsiString
                 ' A field type not listed leaves type at its default, DbType.AnsiString.
                 Select Case vo.field.Types
                     Case FieldType.fieldTypes._CHARACTER
@@ -161,7 +161,7 @@ Namespace Accessor.Db
             For count = 0 To vals.Length - 1
                 Dim vo As FieldValueType = vals(count)
                 Dim param As String = String.Format("{0}{1}", "parameter", count)
-                Dim type As Data.DbType
+                Dim type As Data.DbType = Data.DbType.AnsiString
                 Select Case vo.field.Types
                     Case FieldType.fieldTypes._CHARACTER
                         type = Data.DbType.[String]
