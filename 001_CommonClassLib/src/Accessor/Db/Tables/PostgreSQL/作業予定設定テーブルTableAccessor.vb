@@ -148,7 +148,7 @@ Namespace Accessor.Db.Tables.PostgreSQL
 
         Public Function SelectByIdAndDay3(ByVal 社員ID As Int32, appendSQL As String) As Boolean
 
-            Dim userSql As String = String.Format("社員id = {0}", 社員ID, appendSQL)
+            Dim userSql As String = String.Format("社員id = {0} {1}", 社員ID, appendSQL)
 
             Dim orders As New List(Of OrderParamType)
 
