@@ -104,7 +104,7 @@ Namespace Accessor.Log
 
                 Else
                     'もし今までのデータと新データを合わせたサイズがMAXなら
-                    If myMaxFileSize < System.Text.Encoding.GetEncoding("Shift_JIS").GetByteCount(aMessage) + myFileInfo.Length Then
+                    If myMaxFileSize < System.Text.Encoding.UTF8.GetByteCount(aMessage) + myFileInfo.Length Then
                         '念の為、(最大ファイル数 > 現作業ファイル番号)になっていること確認
                         If myMaxFileNo > myLastFileNo Then
                             ' For example, with a maximum of 1000, a 990-byte file and a 20-byte
