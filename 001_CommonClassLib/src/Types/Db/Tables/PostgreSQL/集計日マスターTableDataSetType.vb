@@ -32,9 +32,9 @@ Public Class 集計日マスターTableDataSetType
     ''' Overwrites all three fields from the given row.
     ''' </summary>
     Public Overrides Sub SetValue(valueSet As DataRow)
-        Me.F_Y = GetValue(valueSet, チャージマスターTableFieldsType.F_Y)
-        Me.集計開始日 = GetValue(valueSet, チャージマスターTableFieldsType.集計開始日)
-        Me.集計終了日 = GetValue(valueSet, チャージマスターTableFieldsType.集計終了日)
+        Me.F_Y = GetValue(valueSet, 集計日マスターTableFieldsType.F_Y)
+        Me.集計開始日 = GetValue(valueSet, 集計日マスターTableFieldsType.集計開始日)
+        Me.集計終了日 = GetValue(valueSet, 集計日マスターTableFieldsType.集計終了日)
     End Sub
 
     ''' <summary>
@@ -44,9 +44,9 @@ Public Class 集計日マスターTableDataSetType
         Dim ret_fields_values As New System.Collections.Generic.List(Of FieldValueType)
 
         With ret_fields_values
-            .Add(New FieldValueType(チャージマスターTableFieldsType.F_Y, Me.F_Y))
-            .Add(New FieldValueType(チャージマスターTableFieldsType.集計開始日, Me.集計開始日))
-            .Add(New FieldValueType(チャージマスターTableFieldsType.集計終了日, Me.集計終了日))
+            .Add(New FieldValueType(集計日マスターTableFieldsType.F_Y, Me.F_Y))
+            .Add(New FieldValueType(集計日マスターTableFieldsType.集計開始日, Me.集計開始日))
+            .Add(New FieldValueType(集計日マスターTableFieldsType.集計終了日, Me.集計終了日))
         End With
 
         Return ret_fields_values
