@@ -238,7 +238,11 @@ Public Class CustomTextBox
 
                     ' Text is cut only when the Shift_JIS byte count is over MaxLength.
                     If String_Count > Me.MaxLength Then
-                        Me.Text = System.Text.Encoding.Default.GetString(encording.GetBytes(Me.Text), 0, Me.MaxLength)
+                        Dim cutText As String = Me.Text
+                        Do While encording.GetByteCount(cutText) > Me.MaxLength
+                            cutText = cutText.Substring(0, cutText.Length - 1)
+                        Loop
+                        Me.Text = cutText
 
                     End If
                 End If
