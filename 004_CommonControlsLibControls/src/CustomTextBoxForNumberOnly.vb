@@ -145,7 +145,7 @@ Public Class CustomTextBoxForNumberOnly
             Dim stringTarget As String = StrConv(Me.Text.Trim(), VbStrConv.Narrow)
 
             ' 数値に対して端数処理を行い、値に設定する
-            Dim targetValueDec As Decimal = Decimal.Parse(stringTarget)
+            Dim targetValueDec As Decimal = CDec(stringTarget)
 
             ' The text is parsed as Decimal and cut to FloatOffset decimals. For example,
             ' 1.235 with FloatOffset 2 gives 1.24 under Round and 1.23 under Drop.
@@ -189,7 +189,7 @@ Public Class CustomTextBoxForNumberOnly
                 Dim Integer_Limit As Integer = 1
 
 
-                Integer_Value = OriginalMath.FractionProcessing(CType(aValue, Decimal), 0, IFractionProcessingKind.FractionProcessingKind.Drop)
+                Integer_Value = OriginalMath.FractionProcessing(CType(_Value, Decimal), 0, IFractionProcessingKind.FractionProcessingKind.Drop)
 
                 ' The limit is 10^IntegerOffset - 1; for example, IntegerOffset 3 gives 999.
                 For cnt As Integer = 1 To _IntegerOffset
@@ -302,7 +302,7 @@ Public Class CustomTextBoxForNumberOnly
             Dim stringTarget As String = StrConv(Me.Text.Trim(), VbStrConv.Narrow)
 
             ' 数値に対して端数処理を行い、値に設定する
-            Dim targetValueDec As Decimal = Decimal.Parse(stringTarget)
+            Dim targetValueDec As Decimal = CDec(stringTarget)
 
             SetValue(OriginalMath.FractionProcessing(targetValueDec, _FloatOffset, _FractionProcessingKind))
         End If
