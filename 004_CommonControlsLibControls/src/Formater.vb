@@ -84,14 +84,16 @@ Public Class Formater
             If i < dot_index Or _
                 dot_index = -1 Then
 
-                If "," <> NewString.Chars(last_index) Then
+                If "," <> NewString.Chars(i) Then
                     digit_count = digit_count + 1
+                Else
+                    digit_count = 0
                 End If
 
                 If digit_count = 3 AndAlso _
-                    i <> 0 And i - 1 <> minus_index Then
+                    i <> 0 And i - 1 <> minus_index AndAlso _
+                    "," <> NewString.Chars(i - 1) Then
                     NewString = NewString.Insert(i, ",")
-                    last_index = NewString.Length - 1
                     digit_count = 0
                 End If
             End If
