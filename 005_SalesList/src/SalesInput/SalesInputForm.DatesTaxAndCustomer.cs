@@ -205,12 +205,9 @@ namespace SalesInput
                             return;
                         }
 
-                        int? num = this._instructionsNumberData.salesListDatas[RowIndex].Quantity;
-                        int valueOrDefault = num.GetValueOrDefault();
-                        int? num2 = target.Quantity;
-                        // A nullable comparison spelled out: the values differ if either the
-                        // numbers or the presence of a value differ.
-                        if (valueOrDefault != num2.GetValueOrDefault() || !(num.HasValue == num2.HasValue))
+                        // The values differ if either the numbers or the presence of a value
+                        // differ.
+                        if (this._instructionsNumberData.salesListDatas[RowIndex].Quantity != target.Quantity)
                         {
                             grid.Rows[e.RowIndex].DefaultCellStyle.BackColor = changeColor;
                         }
@@ -288,9 +285,9 @@ namespace SalesInput
                     }
                     else
                     {
-                        double num4 = money / (double)this._consumptionTaxTableData.税;
-                        int num5 = this.setFraction(num4);
-                        target.UnitPrice = new double?(money - (double)num5);
+                        double taxInPrice = money / (double)this._consumptionTaxTableData.税;
+                        int roundedTax = this.setFraction(taxInPrice);
+                        target.UnitPrice = new double?(money - (double)roundedTax);
                         target.UnitPriceTax = new double?(money);
                     }
                     if (_isInstructionsNumber && this._instructionsNumberData.salesListDatas.Count > RowIndex)
@@ -298,10 +295,7 @@ namespace SalesInput
                         // The display format is reset here and again after recalculation, so the
                         // cell leaves N2 edit mode on every path.
                         grid.Columns[clm_UnitPrice.Name].DefaultCellStyle.Format = clmUnitPriceDefaultCellStyleFormat_EnDouble;
-                        double? num2 = this._instructionsNumberData.salesListDatas[RowIndex].UnitPrice;
-                        double valueOrDefault = num2.GetValueOrDefault();
-                        double? num3 = target.UnitPrice;
-                        if (valueOrDefault != num3.GetValueOrDefault() || !(num2.HasValue == num3.HasValue))
+                        if (this._instructionsNumberData.salesListDatas[RowIndex].UnitPrice != target.UnitPrice)
                         {
                             grid.Rows[e.RowIndex].DefaultCellStyle.BackColor = changeColor;
                         }
@@ -744,29 +738,17 @@ namespace SalesInput
                             BillingPrice += (UnitPriceTax * data.Quantity.Value);
                         }
 
-                        int? quantity = data.Quantity;
-                        double num4 = UnitPriceTax;
-                        double? nullable, nullable2;
-                        if (!quantity.HasValue)
-                        {
-                            nullable = new double?();
-                            nullable2 = nullable;
-                        }
-                        else
-                        {
-                            nullable2 = new double?(quantity.GetValueOrDefault() * num4);
-                        }
-                        tmpTax = nullable2.Value;
+                        tmpTax = data.Quantity.Value * UnitPriceTax;
                     }
 
 
-                    // num7 is computed but feeds no total or display.
-                    int num7 = this.setFraction(UnitPriceTax);
+                    // roundedLineAmount is computed but feeds no total or display.
+                    int roundedLineAmount = this.setFraction(UnitPriceTax);
 
                     this.grid.Rows[i].Cells[this.clm_UnitPrice.Name].Value = ToRoundDown(UnitPriceTax, 2);
                     if (data.Quantity.HasValue)
                     {
-                        num7 *= data.Quantity.Value;
+                        roundedLineAmount *= data.Quantity.Value;
                         totalTax += conTax;
 
                         string cmbValue = cmb_TaxationMethod.SelectedItem.Id;

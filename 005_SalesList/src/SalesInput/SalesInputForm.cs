@@ -80,29 +80,29 @@ namespace SalesInput
                 // 見積データが取得できれば
                 if (ddRows.Count != 0)
                 {
-                    string meno = string.Empty;
-                    string num = string.Empty;
+                    string memo = string.Empty;
+                    string quoteNumbers = string.Empty;
                     // 備考を表示
                     foreach (System.Data.DataRow drs in ddRows)
                     {
                         // 売上連絡用メモ
-                        if (meno.IndexOf(drs[Periphery.見積データテーブル.売上連絡用メモ.ToString()].ToString()) == -1)
+                        if (memo.IndexOf(drs[Periphery.見積データテーブル.売上連絡用メモ.ToString()].ToString()) == -1)
                         {
-                            meno += drs[Periphery.見積データテーブル.売上連絡用メモ.ToString()].ToString();
-                            meno += Environment.NewLine;
+                            memo += drs[Periphery.見積データテーブル.売上連絡用メモ.ToString()].ToString();
+                            memo += Environment.NewLine;
                         }
                         // 見積番号
-                        num = setDataRowData(drs, Periphery.見積データテーブル.見積番号.ToString(), num);
+                        quoteNumbers = setDataRowData(drs, Periphery.見積データテーブル.見積番号.ToString(), quoteNumbers);
 
                         // NOへ変更
-                        num = setDataRowData(drs, Periphery.見積データテーブル.見積書1no.ToString(), num);
-                        num = setDataRowData(drs, Periphery.見積データテーブル.見積書2no.ToString(), num);
-                        num = setDataRowData(drs, Periphery.見積データテーブル.見積書3no.ToString(), num);
-                        num = setDataRowData(drs, Periphery.見積データテーブル.見積書4no.ToString(), num);
+                        quoteNumbers = setDataRowData(drs, Periphery.見積データテーブル.見積書1no.ToString(), quoteNumbers);
+                        quoteNumbers = setDataRowData(drs, Periphery.見積データテーブル.見積書2no.ToString(), quoteNumbers);
+                        quoteNumbers = setDataRowData(drs, Periphery.見積データテーブル.見積書3no.ToString(), quoteNumbers);
+                        quoteNumbers = setDataRowData(drs, Periphery.見積データテーブル.見積書4no.ToString(), quoteNumbers);
                     }
 
-                    _searchData.ProcessMemo = meno;
-                    _searchData.CostQuoteNo = num;
+                    _searchData.ProcessMemo = memo;
+                    _searchData.CostQuoteNo = quoteNumbers;
                 }
 
                 // 顧客ＩＤ

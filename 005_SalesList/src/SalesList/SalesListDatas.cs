@@ -217,7 +217,7 @@ namespace SalesList
             double totalAmount = 0.0;
             double totalAmountTax;
             int fraction;
-            int num;
+            int claimNo;
 
             // With TaxCategory 3, rows whose ClaimNo is at least the highest seen so far are
             // summed without resetting, and rounding happens once at the end with the Fraction of
@@ -229,15 +229,15 @@ namespace SalesList
                 fraction = 0;
                 foreach (SalesListData item in this.data)
                 {
-                    num = 0;
+                    claimNo = 0;
                     if (!string.IsNullOrEmpty(item.ClaimNo))
-                        num = int.Parse(item.ClaimNo);
+                        claimNo = int.Parse(item.ClaimNo);
                     else
-                        num = -1;
+                        claimNo = -1;
                     //明細行の請求Noが現在の請求No以上の場合
-                    if (num >= claimNoTemp)
+                    if (claimNo >= claimNoTemp)
                     {
-                        claimNoTemp = num;
+                        claimNoTemp = claimNo;
 
                         totalAmountTax += item.Quantity * item.UnitPriceForTax;
                         fraction = item.Fraction;
