@@ -674,13 +674,13 @@ namespace SalesInput
             long totalTax = 0L;
             for (int i = 0; i < this._SalesListDatas.Count; i++)
             {
-                double UnitPriceTax, tmpTax;
+                double unitPrice, lineAmount;
                 long conTax;
                 SalesInputData data = this._SalesListDatas[i];
                 if (data.UnitPrice.HasValue && data.Quantity.HasValue)
                 {
-                    UnitPriceTax = 0.0;
-                    tmpTax = 0;
+                    unitPrice = 0.0;
+                    lineAmount = 0;
                     conTax = 0L;
                     
                     // In this mode prices are tax-inclusive. The line tax is derived from the
@@ -690,9 +690,9 @@ namespace SalesInput
                     if (type == _UnitPriceType.UnitPriceTypeA)
                     {
                         data.UnitPriceTax = new double?(this.setRate(data.UnitPriceTax.Value));
-                        UnitPriceTax = data.UnitPriceTax.Value;
-                        conTax = this.setFraction(this._consumptionTaxTableData.getAmountTax(UnitPriceTax) * data.Quantity.Value);
-                        BillingPrice += this.setFraction(UnitPriceTax * data.Quantity.Value) - conTax;
+                        unitPrice = data.UnitPriceTax.Value;
+                        conTax = this.setFraction(this._consumptionTaxTableData.getAmountTax(unitPrice) * data.Quantity.Value);
+                        BillingPrice += this.setFraction(unitPrice * data.Quantity.Value) - conTax;
 
                         int Fraction = 0;
                         if (_MasterCustomerRegData != null)
@@ -706,9 +706,9 @@ namespace SalesInput
                         {
                             Fraction = 1;
                         }
-                        tmpTax = CommonConstantClass.getFraction(UnitPriceTax * data.Quantity.Value, Fraction);
+                        lineAmount = CommonConstantClass.getFraction(unitPrice * data.Quantity.Value, Fraction);
 
-                        totalWithTax += (long)tmpTax;
+                        totalWithTax += (long)lineAmount;
                     }
                     else
                     {
@@ -722,30 +722,30 @@ namespace SalesInput
                         // written back to the line, so the stored UnitPrice is the converted,
                         // truncated figure.
                         data.UnitPrice = new double?(ToRoundDown(this.setRate(data.UnitPrice.Value), 2));
-                        UnitPriceTax = data.UnitPrice.Value;
+                        unitPrice = data.UnitPrice.Value;
                         // The tax is rounded per line, and the inclusive amount is rounded again
                         // after the tax is added.
-                        conTax = this.setFraction(UnitPriceTax * data.Quantity.Value * (double)this._consumptionTaxTableData.税率);
-                        totalWithTax += this.setFraction(conTax + UnitPriceTax * data.Quantity.Value);
+                        conTax = this.setFraction(unitPrice * data.Quantity.Value * (double)this._consumptionTaxTableData.税率);
+                        totalWithTax += this.setFraction(conTax + unitPrice * data.Quantity.Value);
 
                         if (rbn_En.Checked)
                         {
-                            BillingPrice += (this.setFraction(conTax + (UnitPriceTax * data.Quantity.Value))) - conTax;
+                            BillingPrice += (this.setFraction(conTax + (unitPrice * data.Quantity.Value))) - conTax;
                         }
                         else
                         {
                             // Dollar amounts are summed without rounding so the cents are kept.
-                            BillingPrice += (UnitPriceTax * data.Quantity.Value);
+                            BillingPrice += (unitPrice * data.Quantity.Value);
                         }
 
-                        tmpTax = data.Quantity.Value * UnitPriceTax;
+                        lineAmount = data.Quantity.Value * unitPrice;
                     }
 
 
                     // roundedLineAmount is computed but feeds no total or display.
-                    int roundedLineAmount = this.setFraction(UnitPriceTax);
+                    int roundedLineAmount = this.setFraction(unitPrice);
 
-                    this.grid.Rows[i].Cells[this.clm_UnitPrice.Name].Value = ToRoundDown(UnitPriceTax, 2);
+                    this.grid.Rows[i].Cells[this.clm_UnitPrice.Name].Value = ToRoundDown(unitPrice, 2);
                     if (data.Quantity.HasValue)
                     {
                         roundedLineAmount *= data.Quantity.Value;
@@ -756,11 +756,11 @@ namespace SalesInput
                         // other combination shows it rounded by the fraction rule.
                         if (!cmbValue.Equals("3") || rbn_En.Checked)
                         {
-                            this.grid.Rows[i].Cells[this.clm_Amount.Name].Value = this.setFraction(tmpTax);
+                            this.grid.Rows[i].Cells[this.clm_Amount.Name].Value = this.setFraction(lineAmount);
                         }
                         else
                         {
-                            this.grid.Rows[i].Cells[this.clm_Amount.Name].Value = tmpTax;
+                            this.grid.Rows[i].Cells[this.clm_Amount.Name].Value = lineAmount;
                         }
                     }
                 }
@@ -823,16 +823,16 @@ namespace SalesInput
         /// leaves the rate at 0, making the result 0. When conversion is off, the value passes
         /// through unchanged.
         /// </summary>
-        private double setRate(double UnitPriceTax)
+        private double setRate(double price)
         {
             Double rate = 0;
 
             if (_isRate)
             {
                 Double.TryParse(tbx_Rate.Text, out rate);
-                UnitPriceTax *= rate;
+                price *= rate;
             }
-            return UnitPriceTax;
+            return price;
 
         }
 
