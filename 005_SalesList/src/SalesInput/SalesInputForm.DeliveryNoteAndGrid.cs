@@ -148,7 +148,7 @@ namespace SalesInput
                 
                 int RowCnt = 0; //出力行カウンタ
 
-                int PrintCol = InvoicePrintingStartCol;
+                int PrintRow = InvoicePrintingStartRow;
                 
                 int SheetCount = 0;
 
@@ -249,9 +249,9 @@ namespace SalesInput
                         xls.SetSheetName(SheetCount.ToString());
                         RowCnt = 0;
                         // From here on, rows go to the second-page start row. Later code checks
-                        // PrintCol against InvoicePrintingStartCol to tell whether any extra page
+                        // PrintRow against InvoicePrintingStartRow to tell whether any extra page
                         // was made.
-                        PrintCol = InvoicePrintingStartCol2nd;
+                        PrintRow = InvoicePrintingStartRow2nd;
                     }
                     else if(( i == 0) && ((i % RowMax1st) == 0))
                     {
@@ -267,14 +267,14 @@ namespace SalesInput
                         string tempString = string.Empty;
                         tempString = row.Cells[clm_ModelName.Name].Value.ToString();
 
-                        xls.SetTextForRange(InvoicePrintingModelNamePosX, PrintCol + RowCnt
-                            , InvoicePrintingModelNamePosX, PrintCol + RowCnt, tempString);
+                        xls.SetTextForRange(InvoicePrintingModelNamePosX, PrintRow + RowCnt
+                            , InvoicePrintingModelNamePosX, PrintRow + RowCnt, tempString);
                     }
 
                     if (row.Cells[clm_Quantity.Name].Value != null)
                     {
-                        xls.SetTextForRange(InvoicePrintingQuantityPosX, PrintCol + RowCnt
-                            , InvoicePrintingQuantityPosX, PrintCol + RowCnt, row.Cells[clm_Quantity.Name].Value.ToString());
+                        xls.SetTextForRange(InvoicePrintingQuantityPosX, PrintRow + RowCnt
+                            , InvoicePrintingQuantityPosX, PrintRow + RowCnt, row.Cells[clm_Quantity.Name].Value.ToString());
                     }
 
                     if (row.Cells[clm_Unit.Name].Value != null)
@@ -286,8 +286,8 @@ namespace SalesInput
                         // number.
                         if (IsNum && (!row.Cells[clm_Unit.Name].Value.ToString().Equals(CommonProcessLib.CommonConstantClass._BlankCode)))
                         {
-                            xls.SetTextForRange(InvoicePrintingUnitX, PrintCol + RowCnt
-                                , InvoicePrintingUnitX, PrintCol + RowCnt, row.Cells[clm_Unit.Name].FormattedValue.ToString());
+                            xls.SetTextForRange(InvoicePrintingUnitX, PrintRow + RowCnt
+                                , InvoicePrintingUnitX, PrintRow + RowCnt, row.Cells[clm_Unit.Name].FormattedValue.ToString());
                         }
                     }
                     
@@ -299,8 +299,8 @@ namespace SalesInput
                         
                         string UnitPrice = CommonProcessLib.CommonConstantClass.ReplaceComma(tempUnitPrice.ToString("C2", tempCultureInfo));
                        
-                        xls.SetTextForRange(InvoicePrintingUnitPriceX, PrintCol + RowCnt
-                            , InvoicePrintingUnitPriceX, PrintCol + RowCnt, UnitPrice);
+                        xls.SetTextForRange(InvoicePrintingUnitPriceX, PrintRow + RowCnt
+                            , InvoicePrintingUnitPriceX, PrintRow + RowCnt, UnitPrice);
                     }
 
                     if (row.Cells[clm_Amount.Name].Value != null)
@@ -318,14 +318,14 @@ namespace SalesInput
                             double tempAmount = double.Parse(row.Cells[clm_Amount.Name].Value.ToString());
                             Amount = CommonProcessLib.CommonConstantClass.ReplaceComma(tempAmount.ToString("C2", tempCultureInfo));
                         }
-                        xls.SetTextForRange(InvoicePrintingAmountX, PrintCol + RowCnt
-                            , InvoicePrintingAmountX, PrintCol + RowCnt, Amount);
+                        xls.SetTextForRange(InvoicePrintingAmountX, PrintRow + RowCnt
+                            , InvoicePrintingAmountX, PrintRow + RowCnt, Amount);
                     }
 
                     if (row.Cells[clm_Remarks.Name].Value != null)
                     {
-                        xls.SetTextForRange(InvoicePrintingRemarksX, PrintCol + RowCnt
-                            , InvoicePrintingRemarksX, PrintCol + RowCnt, row.Cells[clm_Remarks.Name].Value.ToString());
+                        xls.SetTextForRange(InvoicePrintingRemarksX, PrintRow + RowCnt
+                            , InvoicePrintingRemarksX, PrintRow + RowCnt, row.Cells[clm_Remarks.Name].Value.ToString());
                     }
 
                     RowCnt++;
@@ -408,7 +408,7 @@ namespace SalesInput
                 int writeTaxWordingColIndex = 0;
                 int writeTaxWordingRowIndex = 0;
                 //消費税転記行によって印字位置を変える。
-                if (PrintCol == InvoicePrintingStartCol)
+                if (PrintRow == InvoicePrintingStartRow)
                 {
                     string tempStr = string.Empty;
                     if (rbn_En.Checked == true)

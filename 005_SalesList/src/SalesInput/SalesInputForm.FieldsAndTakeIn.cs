@@ -93,8 +93,8 @@ namespace SalesInput
         /// <summary>
         /// 文言が始まるセル位置
         /// </summary>
-        private static int InvoicePrintingStartCol = 16;
-        private static int InvoicePrintingStartCol2nd = 2;
+        private static int InvoicePrintingStartRow = 16;
+        private static int InvoicePrintingStartRow2nd = 2;
 
         private static int RowMax1st = 18;
         private static int RowMax2nd = 24;

@@ -80,14 +80,14 @@ namespace SalesList
         private static int InvoicePrintingRemarksX = 67;
 
         /// <summary>
-        /// 納品書発行データ入力の開始列
+        /// 納品書発行データ入力の開始行
         /// </summary>
-        private static int InvoicePrintingStartCol = 18;
+        private static int InvoicePrintingStartRow = 18;
 
         /// <summary>
-        /// 納品書発行データ入力の開始列
+        /// 納品書発行データ入力の開始行
         /// </summary>
-        private static int InvoicePrintingStartCol2nd = 2;
+        private static int InvoicePrintingStartRow2nd = 2;
 
         /// <summary>
         /// 納品書発行データ入力の最終行数1stページ

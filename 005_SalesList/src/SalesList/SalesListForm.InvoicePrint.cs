@@ -314,7 +314,7 @@ namespace SalesList
                 int DetailRowCount = 0;
                 int sheetIndex = 0;
                 int rowOffset = 0;
-                int colIndex = InvoicePrintingStartCol;
+                int rowIndex = InvoicePrintingStartRow;
                 //消費税に使用する変数
                 double totalPriceAmount = 0;
                 double totalTaxAmount = 0;
@@ -363,7 +363,7 @@ namespace SalesList
                             // RowMax2nd. Example: with RowMax1st=20 and RowMax2nd=30, new sheets
                             // start at row 20 and row 50. The second test catches row 20, when
                             // sheetIndex is still 1 and the modulo term would be wrong. After the
-                            // first break, colIndex holds the second-sheet start row, and the
+                            // first break, rowIndex holds the second-sheet start row, and the
                             // totals section below relies on that.
                             if ((DetailRowCount != 0 && DetailRowCount % (RowMax2nd * (sheetIndex - 1) + RowMax1st) == 0)
                                 || (DetailRowCount == RowMax1st))
@@ -373,7 +373,7 @@ namespace SalesList
                                 excelObj.ExcelSheetCopy(sheetIndex);
                                 excelObj.SetSheetName(sheetIndex.ToString());     //シート名の変更
                                 rowOffset = 0;
-                                colIndex = InvoicePrintingStartCol2nd;
+                                rowIndex = InvoicePrintingStartRow2nd;
                             }
                             else if (DetailRowCount == 0 && DetailRowCount % RowMax1st == 0)
                             {
@@ -382,24 +382,24 @@ namespace SalesList
                                 excelObj.SetSheetName(sheetIndex.ToString());
                             }
                             //納入日
-                            excelObj.SetTextForRange(InvoicePrintingDeliveryDatePosX, colIndex + rowOffset, InvoicePrintingDeliveryDatePosX, colIndex + rowOffset
+                            excelObj.SetTextForRange(InvoicePrintingDeliveryDatePosX, rowIndex + rowOffset, InvoicePrintingDeliveryDatePosX, rowIndex + rowOffset
                               , checkedSales.DeliveryDate.Value.ToString("yyyy/MM/dd"));
                             //請求書No
-                            excelObj.SetTextForRange(InvoicePrintingInvoiceNumberPosX, colIndex + rowOffset, InvoicePrintingInvoiceNumberPosX, colIndex + rowOffset
+                            excelObj.SetTextForRange(InvoicePrintingInvoiceNumberPosX, rowIndex + rowOffset, InvoicePrintingInvoiceNumberPosX, rowIndex + rowOffset
                                                         , checkedSales.SlipNum.ToString());
                             //型名
                             string modelName = string.Empty;
                             modelName = salesData.ModelName;
-                            excelObj.SetTextForRange(InvoicePrintingModelNamePosX, colIndex + rowOffset, InvoicePrintingModelNamePosX, colIndex + rowOffset
+                            excelObj.SetTextForRange(InvoicePrintingModelNamePosX, rowIndex + rowOffset, InvoicePrintingModelNamePosX, rowIndex + rowOffset
                                                         , modelName);
                             //数量        
-                            excelObj.SetTextForRange(InvoicePrintingQuantityPosX, colIndex + rowOffset, InvoicePrintingQuantityPosX, colIndex + rowOffset
+                            excelObj.SetTextForRange(InvoicePrintingQuantityPosX, rowIndex + rowOffset, InvoicePrintingQuantityPosX, rowIndex + rowOffset
                                                         , salesData.Quantity.ToString());
                             //単位
                             string quantityUnit = get単位(salesData);
                             if (!string.IsNullOrEmpty(quantityUnit))
                             {
-                                excelObj.SetTextForRange(InvoicePrintingUnitX, colIndex + rowOffset, InvoicePrintingUnitX, colIndex + rowOffset, quantityUnit);
+                                excelObj.SetTextForRange(InvoicePrintingUnitX, rowIndex + rowOffset, InvoicePrintingUnitX, rowIndex + rowOffset, quantityUnit);
                             }
                             // price starts as quantity × unit price. Each tax branch below
                             // replaces it, and method 3 keeps it unchanged.
@@ -469,7 +469,7 @@ namespace SalesList
                             // Unit prices always print with 2 decimals, in either currency. The
                             // line amount prints with 0 decimals for yen and 2 for dollars.
                             String priceString = CommonConstantClass.ReplaceComma(unitPrice.ToString("C2", culture));
-                            excelObj.SetTextForRange(InvoicePrintingUnitPriceX, colIndex + rowOffset, InvoicePrintingUnitPriceX, colIndex + rowOffset, priceString);
+                            excelObj.SetTextForRange(InvoicePrintingUnitPriceX, rowIndex + rowOffset, InvoicePrintingUnitPriceX, rowIndex + rowOffset, priceString);
                             string amountStr = string.Empty;
                             if (checkedSalesList[0].CurrencyFlag == 0)
                             {
@@ -479,9 +479,9 @@ namespace SalesList
                             {
                                 amountStr = CommonConstantClass.ReplaceComma(price.ToString("C2", culture));
                             }
-                            excelObj.SetTextForRange(InvoicePrintingAmountX, colIndex + rowOffset, InvoicePrintingAmountX, colIndex + rowOffset, amountStr);
+                            excelObj.SetTextForRange(InvoicePrintingAmountX, rowIndex + rowOffset, InvoicePrintingAmountX, rowIndex + rowOffset, amountStr);
                             //備考
-                            excelObj.SetTextForRange(InvoicePrintingRemarksX, colIndex + rowOffset, InvoicePrintingRemarksX, colIndex + rowOffset, salesData.Remarks);
+                            excelObj.SetTextForRange(InvoicePrintingRemarksX, rowIndex + rowOffset, InvoicePrintingRemarksX, rowIndex + rowOffset, salesData.Remarks);
                             rowOffset++;
                             DetailRowCount++;
                         }
@@ -625,7 +625,7 @@ namespace SalesList
                 int wordingCol = 0;
                 int candidateRow = 0;
                 //ExcelObject は2行目をシートを上書きするみたいなので、2枚目の初回。
-                if (colIndex == InvoicePrintingStartCol)
+                if (rowIndex == InvoicePrintingStartRow)
                 {
                     if (checkedSalesList[0].CurrencyFlag == 0)
                     {
