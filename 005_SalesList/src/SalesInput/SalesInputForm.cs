@@ -733,35 +733,35 @@ namespace SalesInput
                 sdb.Connect();
 
                 // 税区分コンボボックス
-                DataRowCollection taxCategoryRows = sdb.Select区分マスターFor区分id(CommonConstantClass.区分コード_税区分);
+                DataRowCollection masterRows = sdb.Select区分マスターFor区分id(CommonConstantClass.区分コード_税区分);
 
                 CustomComboBoxItemType item;
 
-                foreach (DataRow taxCategoryRow in taxCategoryRows)
+                foreach (DataRow masterRow in masterRows)
                 {
-                    item = new CustomComboBoxItemType(taxCategoryRow[共通TableDataSetType.区分コード.ToString()].ToString(), taxCategoryRow[共通TableDataSetType.名称.ToString()].ToString());
+                    item = new CustomComboBoxItemType(masterRow[共通TableDataSetType.区分コード.ToString()].ToString(), masterRow[共通TableDataSetType.名称.ToString()].ToString());
                     cmb_TaxCategory.Items.Add(item);
                 }
                 cmb_TaxCategory.SelectedIndex = 0;
 
                 // 課税方法コンボボックス
-                taxCategoryRows = sdb.Select区分マスターFor区分id(CommonConstantClass.区分コード_課税方法);
+                masterRows = sdb.Select区分マスターFor区分id(CommonConstantClass.区分コード_課税方法);
 
-                foreach (DataRow taxCategoryRow in taxCategoryRows)
+                foreach (DataRow masterRow in masterRows)
                 {
-                    item = new CustomComboBoxItemType(taxCategoryRow[共通TableDataSetType.区分コード.ToString()].ToString(), taxCategoryRow[共通TableDataSetType.名称.ToString()].ToString());
+                    item = new CustomComboBoxItemType(masterRow[共通TableDataSetType.区分コード.ToString()].ToString(), masterRow[共通TableDataSetType.名称.ToString()].ToString());
 
                     cmb_TaxationMethod.Items.Add(item);
                 }
                 cmb_TaxationMethod.SelectedIndex = 0;
 
                 // 取引先
-                taxCategoryRows = sdb.Select顧客マスター();
+                masterRows = sdb.Select顧客マスター();
 
-                foreach (DataRow taxCategoryRow in taxCategoryRows)
+                foreach (DataRow masterRow in masterRows)
                 {
-                    item = new CustomComboBoxItemType(taxCategoryRow[顧客マスターTableDataSetType.得意先コード.ToString()].ToString(), taxCategoryRow[顧客マスターTableDataSetType.会社名.ToString()].ToString());
-                    item._Code = taxCategoryRow[顧客マスターTableDataSetType.顧客id.ToString()].ToString();
+                    item = new CustomComboBoxItemType(masterRow[顧客マスターTableDataSetType.得意先コード.ToString()].ToString(), masterRow[顧客マスターTableDataSetType.会社名.ToString()].ToString());
+                    item._Code = masterRow[顧客マスターTableDataSetType.顧客id.ToString()].ToString();
                     cmb_CustomerName.Items.Add(item);
                 }
                 item = new CustomComboBoxItemType(CommonConstantClass._BlankCode, CommonConstantClass._BlankName);
