@@ -229,17 +229,17 @@ Public Class CustomTextBox
             ' one byte. Text that is empty or only white space is left alone.
             Case MaxLengthKinds.Byte
                 ' バイト数を基準としてチェック
-                Dim encording As System.Text.Encoding = System.Text.Encoding.GetEncoding("Shift_JIS")
+                Dim shiftJis As System.Text.Encoding = System.Text.Encoding.GetEncoding("Shift_JIS")
 
                 ' 未入力のチェックを行う
                 If Not IsEmptyValue(True) Then
                     ' 入力されていた場合は、MaxLengthを超過した分をカットする
-                    Dim String_Count As Integer = encording.GetByteCount(Me.Text)
+                    Dim String_Count As Integer = shiftJis.GetByteCount(Me.Text)
 
                     ' Text is cut only when the Shift_JIS byte count is over MaxLength.
                     If String_Count > Me.MaxLength Then
                         Dim cutText As String = Me.Text
-                        Do While encording.GetByteCount(cutText) > Me.MaxLength
+                        Do While shiftJis.GetByteCount(cutText) > Me.MaxLength
                             cutText = cutText.Substring(0, cutText.Length - 1)
                         Loop
                         Me.Text = cutText
