@@ -209,9 +209,9 @@ namespace SalesInput
                 // 為替レート
                 if (row[売上管理テーブルDataSetType.為替レート.ToString()] != null && !string.IsNullOrEmpty(row[売上管理テーブルDataSetType.為替レート.ToString()].ToString()))
                 {
-                    double val2 = 0;
-                    double.TryParse(row[売上管理テーブルDataSetType.為替レート.ToString()].ToString(), out val2);
-                    _searchData.ExchangeRate = val2;
+                    double exchangeRate = 0;
+                    double.TryParse(row[売上管理テーブルDataSetType.為替レート.ToString()].ToString(), out exchangeRate);
+                    _searchData.ExchangeRate = exchangeRate;
                 }
                 else
                 {
@@ -252,20 +252,20 @@ namespace SalesInput
                     // 売上詳細からデータを取得
                     if (ss.SalesDetailsID != null)
                     {
-                        DataRowCollection rows2 = sdb.Selec売上詳細マスターFor売上詳細id(ss.SalesDetailsID.Value);
-                        if (rows2.Count > 0)
+                        DataRowCollection detailRows = sdb.Selec売上詳細マスターFor売上詳細id(ss.SalesDetailsID.Value);
+                        if (detailRows.Count > 0)
                         {
-                            DataRow row2 = rows2[0];
-                            ss.ProcessName = row2[売上詳細マスタDataSetType.工程.ToString()].ToString();
+                            DataRow detailRow = detailRows[0];
+                            ss.ProcessName = detailRow[売上詳細マスタDataSetType.工程.ToString()].ToString();
                             int no = 0;
-                            flag = int.TryParse(row2[売上詳細マスタDataSetType.工程詳細no.ToString()].ToString(), out no);
+                            flag = int.TryParse(detailRow[売上詳細マスタDataSetType.工程詳細no.ToString()].ToString(), out no);
                             if (flag)
                             {
                                 ss.ProcessDetailsNo = no;
                             }
-                            ss.ProcessMoreName = row2[売上詳細マスタDataSetType.工程詳細.ToString()].ToString();
+                            ss.ProcessMoreName = detailRow[売上詳細マスタDataSetType.工程詳細.ToString()].ToString();
                             no = 0;
-                            flag = int.TryParse(row2[売上詳細マスタDataSetType.売上id.ToString()].ToString(), out no);
+                            flag = int.TryParse(detailRow[売上詳細マスタDataSetType.売上id.ToString()].ToString(), out no);
                             if (flag)
                             {
                                 ss.EarningsID = no;

@@ -683,26 +683,26 @@ namespace SalesList
                         excelObj.SetTextForRange(AddressCol, templateRow, AddressCol, templateRow, _billingMasterData.Address2);
                     }
                     //企業名
-                    string tempStr = _billingMasterData.BillingName;
+                    string companyName = _billingMasterData.BillingName;
                     string titleStr = string.Empty;
-                    tempStr = CommonConstantClass.changeCompanyAcronym(tempStr);
+                    companyName = CommonConstantClass.changeCompanyAcronym(companyName);
                     if (checkedSalesList[0].CurrencyFlag == 0)
                     {
                         titleStr = _billingMasterData.Title;
                     }
                     templateRow++;
-                    string tempStr2 = string.Format("{0} {1}", tempStr, titleStr);
-                    excelObj.SetTextForRange(AddressCol, templateRow, AddressCol, templateRow, tempStr2);
+                    string addressee = string.Format("{0} {1}", companyName, titleStr);
+                    excelObj.SetTextForRange(AddressCol, templateRow, AddressCol, templateRow, addressee);
                 }
                 else
                 {
                     //企業名
-                    string tempTempStr = _billingMasterData.BillingName;
-                    string tempTitleStr = string.Empty;
-                    tempTempStr = CommonConstantClass.changeCompanyAcronym(tempTempStr);
+                    string companyName = _billingMasterData.BillingName;
+                    string titleStr = string.Empty;
+                    companyName = CommonConstantClass.changeCompanyAcronym(companyName);
 
-                    string tempTempStr2 = string.Format("{0} {1}", tempTempStr, tempTitleStr);
-                    excelObj.SetTextForRange(AddressCol, templateRow, AddressCol, templateRow, tempTempStr2);
+                    string addressee = string.Format("{0} {1}", companyName, titleStr);
+                    excelObj.SetTextForRange(AddressCol, templateRow, AddressCol, templateRow, addressee);
                     templateRow++;
                     //住所欄
                     excelObj.SetTextForRange(AddressCol, templateRow, AddressCol, templateRow, _billingMasterData.Address1);

@@ -371,10 +371,10 @@ namespace SalesList
                         dbAccess.Delete請求書管理テーブルFrom伝票番号(deliveryNo);
 
                         // 売上詳細マスターFor売上id
-                        DataRowCollection rows4 = dbAccess.Select売上マスターFor伝票番号(deliveryNo);
-                        foreach (DataRow row2 in rows4)
+                        DataRowCollection salesMasterRows = dbAccess.Select売上マスターFor伝票番号(deliveryNo);
+                        foreach (DataRow salesMasterRow in salesMasterRows)
                         {
-                            int uriageId = (int)row2["売上id"];
+                            int uriageId = (int)salesMasterRow["売上id"];
                             dbAccess.Delete売上詳細マスターFor売上id(uriageId);
                         }
 
@@ -398,10 +398,10 @@ namespace SalesList
 
                 // ファイル名の取得
                 #region NAS
-                foreach (DataRowCollection rows1 in fileIndexRows)
+                foreach (DataRowCollection slipRows in fileIndexRows)
                 {
                     //納品書
-                    foreach (DataRow row in rows1)
+                    foreach (DataRow row in slipRows)
                     {
                         String registrationKind = string.Empty;
                         String customerName = row["請求先名"].ToString();
