@@ -110,15 +110,15 @@ namespace SalesInput
                 string CurrentPath = Directory.GetCurrentDirectory();
                 string LocalPath = string.Format("{0}{1}"
                                     , CommonConstantClass.LOCAL_DIRECTORY_SLIP_PATH, outputFileName);
-                string LocalPath2 = string.Format(@"{0}\{1}"
+                string LocalFolder = string.Format(@"{0}\{1}"
                                     , CurrentPath, CommonConstantClass.LOCAL_DIRECTORY_SLIP_PATH);
                 // The constant is joined with no separator added, so it must carry its own leading
                 // and trailing separators for this path to be valid.
-                string LocalPath3 = CurrentPath + LocalPath;
+                string LocalFullPath = CurrentPath + LocalPath;
 
                 string Message = InitParam.NAS.GeneralAffairsPath + "は存在しません" + "\n" +
                                                     "ファイル" + Environment.NewLine +
-                                                    outputFileName + "は" + LocalPath2 + "に出力しています";
+                                                    outputFileName + "は" + LocalFolder + "に出力しています";
                 Message = string.Format(Message);
 
                 System.Windows.Forms.MessageBox.Show(Message, System.Windows.Forms.Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1);
@@ -126,7 +126,7 @@ namespace SalesInput
                 // The local folder is created after the message box, so the file is written even
                 // when the share is unreachable.
                 Directory.CreateDirectory(CurrentPath + CommonConstantClass.LOCAL_DIRECTORY_SLIP_PATH);
-                KikakuPath = LocalPath3;
+                KikakuPath = LocalFullPath;
             }
 
             // The template is copied over any existing file of the same name, so printing the same
