@@ -20,6 +20,14 @@ Public MustInherit Class DbTableAccessor(Of T As ITableDataSet)
     ''' clause.
     ''' </summary>
     Protected MustOverride Function SetOrderForSelectAll() As List(Of OrderParamType)
+
+    ''' <summary>
+    ''' True for a key that writes no positional marker (IN, IS NULL or IS NOT NULL in "?" style),
+    ''' so it takes no place in the parameter list.
+    ''' </summary>
+    Private Function _WritesNoMarker(p As KeyParamType) As Boolean
+        Return _placeHolder = "?" AndAlso (p.conditionPattern = KeyParamType.ConditionPatterns._IN OrElse p.conditionPattern = KeyParamType.ConditionPatterns._ISNULL OrElse p.conditionPattern = KeyParamType.ConditionPatterns._ISNOTNULL)
+    End Function
 #End Region
 
     ''' <summary>
@@ -189,7 +197,7 @@ Public MustInherit Class DbTableAccessor(Of T As ITableDataSet)
                 ' positions stay aligned with the placeholder numbers. Positional style skips keys
                 ' that write no marker.
                 For Each p In keyParameters
-                    If _placeHolder = "?" AndAlso (p.conditionPattern = KeyParamType.ConditionPatterns._IN OrElse p.conditionPattern = KeyParamType.ConditionPatterns._ISNULL OrElse p.conditionPattern = KeyParamType.ConditionPatterns._ISNOTNULL) Then Continue For
+                    If _WritesNoMarker(p) Then Continue For
                     parameters.Add(New FieldValueType(p.keyField, p.value))
                 Next
             End If
@@ -450,7 +458,7 @@ Public MustInherit Class DbTableAccessor(Of T As ITableDataSet)
             '　keyField
             If keyParameters IsNot Nothing Then
                 For Each p In keyParameters
-                    If _placeHolder = "?" AndAlso (p.conditionPattern = KeyParamType.ConditionPatterns._IN OrElse p.conditionPattern = KeyParamType.ConditionPatterns._ISNULL OrElse p.conditionPattern = KeyParamType.ConditionPatterns._ISNOTNULL) Then Continue For
+                    If _WritesNoMarker(p) Then Continue For
                     parameters.Add(New FieldValueType(p.keyField, p.value))
                 Next
             End If
@@ -533,7 +541,7 @@ Public MustInherit Class DbTableAccessor(Of T As ITableDataSet)
             '　キーパラメータから生成する
             If keyParameters IsNot Nothing Then
                 For Each p In keyParameters
-                    If _placeHolder = "?" AndAlso (p.conditionPattern = KeyParamType.ConditionPatterns._IN OrElse p.conditionPattern = KeyParamType.ConditionPatterns._ISNULL OrElse p.conditionPattern = KeyParamType.ConditionPatterns._ISNOTNULL) Then Continue For
+                    If _WritesNoMarker(p) Then Continue For
                     parameters.Add(New FieldValueType(p.keyField, p.value))
                 Next
             End If
