@@ -28,4 +28,22 @@ Public Class DBAccessTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub SalesSlipWithNoEnteringUserIsInsertedAndUpdatedWithANullUser()
+        Dim info As New InitializingInfo(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, Globals.InitFileName))
+        info.Read()
+        Dim db As New Db.DBAccess(info)
+        db.Connect()
+        Try
+            Dim slip As Integer = db.Select売上管理テーブルFor伝票番NextVal()
+            db.Insert売上管理テーブル(slip, "", 1, 1, Date.Today, Date.Today, Date.Today, "1", 1, 0, Nothing, 1, "", "", 1, 0, 0, Nothing, 1, 1)
+            Assert.True(db.Update売上管理テーブル(slip, "", 1, 1, Date.Today, Date.Today, Date.Today, "1", 1, 0, Nothing, 1, "メモ", "", 1, 0, 0, Nothing, 1, 1))
+            Dim row = db.Select売上管理テーブルFor伝票番号(slip)(0)
+            Assert.Equal("メモ", row("メモ"))
+            Assert.Equal(DBNull.Value, row("入力者"))
+        Finally
+            db.Disconnect()
+        End Try
+    End Sub
+
 End Class

@@ -332,7 +332,11 @@ Namespace Db
                 End If
                 sql &= String.Format("{0}, ", 伝票発行状態)
                 sql &= String.Format("{0}, ", 入金状態)
-                sql &= String.Format("{0}, ", 入力者)
+                If 入力者.HasValue Then
+                    sql &= String.Format("{0}, ", 入力者)
+                Else
+                    sql &= String.Format("{0}, ", "Null")
+                End If
                 ' 更新日時 is the client's local clock at second precision, not the server's time.
                 sql &= String.Format("'{0}', ", Date.Now.ToString("yyyy-MM-dd HH:mm:ss"))
                 sql &= String.Format("{0}, ", 請求先no)
@@ -442,7 +446,11 @@ Namespace Db
                 End If
                 sql &= String.Format("""伝票発行状態""={0}, ", 伝票発行状態)
                 sql &= String.Format("""入金状態""={0}, ", 入金状態)
-                sql &= String.Format("""入力者""={0}, ", 入力者)
+                If 入力者.HasValue Then
+                    sql &= String.Format("""入力者""={0}, ", 入力者)
+                Else
+                    sql &= String.Format("""入力者""={0}, ", "Null")
+                End If
                 sql &= String.Format("""更新日時""='{0}', ", Date.Now.ToString("yyyy-MM-dd HH:mm:ss"))
                 sql &= String.Format("""請求先no""={0}, ", 請求先no)
                 sql &= String.Format("""メモ""='{0}', ", EscapeSqlText(メモ))
