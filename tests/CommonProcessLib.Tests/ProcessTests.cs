@@ -12,6 +12,12 @@ namespace CommonProcessLib.Tests
     public class ProcessTests
     {
         [Fact]
+        public void MidByteCutsFromTheStartByteEvenWhenTheLengthCoversTheWholeText()
+        {
+            Assert.Equal("いう", StringOperation.MidByte("あいう", 3, 6));
+        }
+
+        [Fact]
         public void StaffInfoReadsTheStaffMemberWithItsInfoRow()
         {
             TestSupport.InitGlobals();

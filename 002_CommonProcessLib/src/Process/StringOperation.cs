@@ -102,15 +102,15 @@ namespace CommonProcessLib.Process
                 throw e;
             }
 
-            //対象文字列のバイト数が指定バイト数以下の場合は、何もしない。
-            if (GetByteCount(aTarget) > ByteSize)
+            //先頭から切り出し、対象文字列のバイト数が指定バイト数以下の場合は、何もしない。
+            if (StartValue > 1 || GetByteCount(aTarget) > ByteSize)
             {
                 System.Text.Encoding encoding = System.Text.Encoding.GetEncoding(ENCODINGTYPE);
                 byte[] tmp = encoding.GetBytes(aTarget);
 
                 // A cut that lands inside a two-byte character is decoded by the encoding, not by
                 // this method.
-                Ret = encoding.GetString(tmp, StartValue - 1, ByteSize);
+                Ret = encoding.GetString(tmp, StartValue - 1, Math.Min(ByteSize, tmp.Length - (StartValue - 1)));
             }
 
             return Ret;
