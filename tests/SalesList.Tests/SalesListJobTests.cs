@@ -159,6 +159,18 @@ namespace SalesList.Tests
         }
 
         [Fact]
+        public void TaxCategoryThreeTotalsOnlyTheRowsOfTheHighestClaimNumber()
+        {
+            var datas = new SalesListDatas { TaxCategory = 3 };
+            datas.data.Add(new SalesListData { ClaimNo = "1", Quantity = 1, UnitPriceForTax = 1100, Fraction = 1 });
+            datas.data.Add(new SalesListData { ClaimNo = "2", Quantity = 2, UnitPriceForTax = 550, Fraction = 1 });
+
+            datas.getTotalAmountTaxForNewSlipNum();
+
+            Assert.Equal(1100, datas.TotalAmountTaxForNewSlipNum);
+        }
+
+        [Fact]
         public void SavedPatternSetsTheFiltersWithDatesRelativeToToday()
         {
             int recent = Slip(5301, DateTime.Today.AddDays(-1), DateTime.Today, new object[] { "筐体", 1, 800 });

@@ -219,10 +219,10 @@ namespace SalesList
             int fraction;
             int claimNo;
 
-            // With TaxCategory 3, rows whose ClaimNo is at least the highest seen so far are
-            // summed without resetting, and rounding happens once at the end with the Fraction of
-            // the last row added. Example: ClaimNo 1, 2, 1, 2 sums the first, second and fourth
-            // rows.
+            // With TaxCategory 3, a higher ClaimNo restarts the sum and an equal one adds, so only
+            // the rows with the highest ClaimNo are summed. Rounding happens once at the end with
+            // the Fraction of the last row added. Example: ClaimNo 1, 2, 1, 2 sums the second and
+            // fourth rows.
             if (this.TaxCategory == 3)
             {
                 totalAmountTax = 0.0;
@@ -237,6 +237,8 @@ namespace SalesList
                     //明細行の請求Noが現在の請求No以上の場合
                     if (claimNo >= claimNoTemp)
                     {
+                        if (claimNo > claimNoTemp)
+                            totalAmountTax = 0.0;
                         claimNoTemp = claimNo;
 
                         totalAmountTax += item.Quantity * item.UnitPriceForTax;
